@@ -1,0 +1,17 @@
+Public Class WaitForm
+
+    Private Sub frmWait_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        ' Every close request, including Close() from code, is cancelled, so this form can only be
+        ' hidden.
+        e.Cancel = True
+    End Sub
+
+    Private Sub WaitForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+
+        '-- Move the form up a little bit (since it is in the center of the screen anyway)...
+        Dim UP_BY_PIXELS = 117
+        ' This replaces the designer's CenterScreen position.
+        Me.Location = New Point(CInt((Screen.PrimaryScreen.WorkingArea.Width - Me.Width) / 2), _
+                                CInt((Screen.PrimaryScreen.WorkingArea.Height - Me.Height) / 2) - UP_BY_PIXELS)
+    End Sub
+End Class
