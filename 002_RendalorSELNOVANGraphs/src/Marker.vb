@@ -9,6 +9,8 @@ Public Class Marker
   Public Enum MoveModeType
     Interpolate
     SnapToPoint
+    _xy
+    MoveModeUserDefined
   End Enum
 
   <Description("Sets if the marker snaps to the data points or not when being moved.")> _
