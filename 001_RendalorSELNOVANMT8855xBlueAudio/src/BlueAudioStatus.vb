@@ -324,6 +324,13 @@ Public Class BlueAudioStatus
 
 #Region "Helper Methods; should not be called from outside this file"
     ''' <summary>
+    ''' The name of a setting as the user reads it: the SettingsId split into words, e.g. "Signal Level Start".
+    ''' </summary>
+    Private Function GetErrorTextFromSettingsID(ByVal settingId As SettingsId) As String
+        Return System.Text.RegularExpressions.Regex.Replace(settingId.ToString(), "(?<=[a-z0-9])(?=[A-Z])", " ")
+    End Function
+
+    ''' <summary>
     ''' Takes in the static configuration data from the Library (mActiveConfig)
     ''' and translates it in order to set the corresponding entities in the UI
     ''' </summary>

@@ -1,5 +1,5 @@
 Imports Rendalor.SELNOVAN.MT8855x.TestSet
-Imports UserInterfaceBase = Rendalor.SELNOVAN.MT8855x.WindowsUserInterface.UserInterfaceBase
+Imports UserInterfaceBase = Rendalor.SELNOVAN.MT8855x.BlueAudio.UserInterfaceBase
 
 Partial Public Class Convert
 

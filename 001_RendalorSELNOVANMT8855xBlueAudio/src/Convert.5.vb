@@ -1,6 +1,6 @@
 Imports Rendalor.SELNOVAN.MT8855x.TestSet.MT8855
 Imports Rendalor.SELNOVAN.MT8855x.BlueAudio.AutoTest
-Imports DatabaseAccessLayer
+Imports Rendalor.SELNOVAN.MT8855x.BlueAudio.DatabaseAccessLayer
 
 Partial Public Class Convert
 

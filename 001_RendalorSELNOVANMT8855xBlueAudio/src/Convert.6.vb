@@ -1,6 +1,4 @@
-Imports Rendalor.SELNOVAN.Framework
-Imports UserInterfaceBase
-Imports Rendalor.SELNOVAN.MT8855x.Settings
+Imports Rendalor.SELNOVAN.MT8855x.BlueAudio.UserInterfaceBase
 Imports Rendalor.SELNOVAN.MT8855x.TestSet
 
 Partial Public Class Convert

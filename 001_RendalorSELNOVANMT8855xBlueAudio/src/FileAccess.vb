@@ -546,6 +546,30 @@ Public Class HandleUSBConnections
 
 #End Region
 
+#Region "Constructor"
+
+    ''' <summary>
+    ''' Registers the owner window for device interface notifications of the MT8855A class GUID. Where Windows'
+    ''' device notifications are not available, no messages arrive and the handle stays zero.
+    ''' </summary>
+    Public Sub New(ByVal owner As Form, ByVal enable As Boolean)
+        Enabled = enable
+        DevBroadcastDeviceInterface = New DEV_BROADCAST_DEVICEINTERFACE
+        size = System.Runtime.InteropServices.Marshal.SizeOf(DevBroadcastDeviceInterface)
+        DevBroadcastDeviceInterface.dbcc_size = size
+        DevBroadcastDeviceInterface.dbcc_devicetype = DBT_DEVTYPE_DEVICEINTERFACE
+        DevBroadcastDeviceInterface.dbcc_classguid = New Guid(MT8855A_GUID)
+        DevBroadcastDeviceInterfaceBuffer = System.Runtime.InteropServices.Marshal.AllocHGlobal(size)
+        System.Runtime.InteropServices.Marshal.StructureToPtr(DevBroadcastDeviceInterface, DevBroadcastDeviceInterfaceBuffer, False)
+        Try
+            DevDeviceNoticationHandle = HandleUSBModule.RegisterDeviceNotification(owner.Handle, DevBroadcastDeviceInterfaceBuffer, DEVICE_NOTIFY_WINDOW_HANLDE)
+        Catch ex As Exception When TypeOf ex Is DllNotFoundException OrElse TypeOf ex Is EntryPointNotFoundException
+            DevDeviceNoticationHandle = IntPtr.Zero
+        End Try
+    End Sub
+
+#End Region
+
 #Region "Properties"
 
     Public Property Enable() As Boolean

@@ -1,4 +1,3 @@
-Imports Rendalor.SELNOVAN.MT8855x.TestSet.MT8855
 Imports Rendalor.SELNOVAN.MT8855x.BlueAudio.UserInterfaceBase
 
 ''' <summary>
@@ -1332,6 +1331,51 @@ Public Class GraphicalMeasurementResultForm
 
         DrawFrequencyResponseMeasurementResults()
     End Sub
+
+    ''' <summary>
+    ''' Rebuilds the frequency response graph from the stored data: the limit lines, the left
+    ''' channel, the right channel for stereo results and the golden trace while Display is ticked.
+    ''' Frequencies arrive in Hz and are plotted in kHz.
+    ''' </summary>
+    Private Sub DrawFrequencyResponseMeasurementResults()
+        mGraph.DataSeries.Clear()
+        ConfigureLimits()
+
+        With mFrequencyResponseMeasurementResultData
+            mLeftChannelDataSeries = AddFrequencyResponseDataSeries(mLeftChannelDataSeriesColour, mLeftChannelDataSeriesName, .maxindex, .frequencyValues, .leftChannelResults)
+            If .stereo Then
+                mRightChannelDataSeries = AddFrequencyResponseDataSeries(mRightChannelDataSeriesColour, mRightChannelDataSeriesName, .maxindex, .frequencyValues, .rightChannelResults)
+            End If
+        End With
+        With mFrequencyResponseMeasurementReferenceData
+            If .enabled Then
+                AddFrequencyResponseDataSeries(mReferenceDataSeriesColour, "Ref " & mLeftChannelDataSeriesName, .numberOfPoints, .frequencyValues, .leftChannelResults)
+                If .stereo Then
+                    AddFrequencyResponseDataSeries(mReferenceDataSeriesColour, "Ref " & mRightChannelDataSeriesName, .numberOfPoints, .frequencyValues, .rightChannelResults)
+                End If
+            End If
+        End With
+
+        mGraph.Update()
+        mGraph.Refresh()
+    End Sub
+
+    ''' <summary>
+    ''' Adds the first numberOfPoints points as a series; returns Nothing and adds nothing when
+    ''' there are no points.
+    ''' </summary>
+    Private Function AddFrequencyResponseDataSeries(ByVal colour As Color, ByVal name As String, ByVal numberOfPoints As Integer, ByVal frequencyValues() As Double, ByVal results() As Double) As Graphs.Series
+        If numberOfPoints < 1 OrElse frequencyValues Is Nothing OrElse results Is Nothing Then Return Nothing
+
+        Dim lDataSeries As New Graphs.Series(colour, numberOfPoints - 1, name)
+        For i As Integer = 0 To numberOfPoints - 1
+            lDataSeries.Points(i).X = frequencyValues(i) / mFrequencyHzTokHzDivisor
+            lDataSeries.Points(i).Y = results(i)
+        Next i
+        lDataSeries.DisplayDetails = True
+        mGraph.DataSeries.Add(lDataSeries)
+        Return lDataSeries
+    End Function
 
     Public Function GetFrequencyResponseMeasurementResults() As FrequencyResponseMeasurementResult
         Return mFrequencyResponseMeasurementResultData

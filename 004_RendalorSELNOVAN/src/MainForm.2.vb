@@ -228,6 +228,75 @@ Partial Public Class MainForm
   Protected Sub OnCurrentEnabledOptionsRequested(ByVal e As CurrentEnabledOptionsRequestedEventArgs)
     RaiseEvent CurrentEnabledOptionsRequested(Me, e)
   End Sub
+
+  Protected Sub OnActiveTestSetChangedUpdated(ByVal e As ActiveTestSetChangedEventArgs)
+    RaiseEvent ActiveTestSetChangedUpdated(Me, e)
+  End Sub
+
+  Protected Sub OnAutomatedCalibrationStartRequested(ByVal e As CalibrationEventArgs)
+    RaiseEvent AutomatedCalibrationStartRequested(Me, e)
+  End Sub
+
+  Protected Sub OnAutomatedCalibrationStopRequested(ByVal e As System.EventArgs)
+    RaiseEvent AutomatedCalibrationStopRequested(Me, e)
+  End Sub
+
+  Protected Sub OnBluetoothConfigurationUpdated(ByVal e As BluetoothConfigurationUpdatedEventArgs)
+    RaiseEvent BluetoothConfigurationUpdated(Me, e)
+  End Sub
+
+  Protected Sub OnBluetoothConnectionEnableUpdated(ByVal e As BluetoothConnectionEnableUpdatedEventArgs)
+    RaiseEvent BluetoothConnectionEnableUpdated(Me, e)
+  End Sub
+
+  Protected Sub OnSystemModeUpdated(ByVal e As SystemModeUpdatedEventArgs)
+    RaiseEvent SystemModeUpdated(Me, e)
+  End Sub
+
+  Protected Sub OnBluetoothConnectionRequested(ByVal e As BluetoothConnectionRequestedEventArgs)
+    RaiseEvent BluetoothConnectionRequested(Me, e)
+  End Sub
+
+  Protected Sub OnBluetoothConnectionHistoryRequested(ByVal e As System.EventArgs)
+    RaiseEvent BluetoothConnectionHistoryRequested(Me, e)
+  End Sub
+
+  Protected Sub OnBluetoothDisconnectionRequested(ByVal e As System.EventArgs)
+    RaiseEvent BluetoothDisconnectionRequested(Me, e)
+  End Sub
+
+  Protected Sub OnBluetoothInquiryRequested(ByVal e As System.EventArgs)
+    RaiseEvent BluetoothInquiryRequested(Me, e)
+  End Sub
+
+  Protected Sub OnLogControlRequested(ByVal e As LogControlArgs)
+    RaiseEvent LogControlRequested(Me, e)
+  End Sub
+
+  Protected Sub OnDatabaseQueryUpdated(ByVal e As DatabaseQueryUpdatedEventArgs)
+    RaiseEvent DatabaseQueryUpdated(Me, e)
+  End Sub
+
+  Protected Sub OnDatabaseDisplayReport(ByVal e As DatabaseDisplayReportEventArgs)
+    RaiseEvent DatabaseDisplayReport(Me, e)
+  End Sub
+
+  Protected Sub OnDatabaseStatus(ByVal e As DatabaseStatusEventArgs)
+    RaiseEvent DatabaseStatus(Me, e)
+  End Sub
+
+  Protected Sub OnDisplayFirmwareLoader()
+    RaiseEvent DisplayFirmwareLoader()
+  End Sub
+
+  ''' <summary>
+  ''' The frequency response results currently held by the frequency response window.
+  ''' </summary>
+  Public ReadOnly Property GetFrequencyResponseResults() As UserInterfaceBase.FrequencyResponseMeasurementResult
+    Get
+      Return mFrequencyResponseMeasurementResultForm.GetFrequencyResponseMeasurementResults()
+    End Get
+  End Property
 #End Region
 
 #Region "AboutToolStripMenuItem_Click handles AboutToolStripMenuItem.Click"

@@ -2,10 +2,8 @@ Option Strict On
 Option Explicit On
 
 Imports System.IO
-Imports Rendalor.SELNOVAN.MT8855x.TestSet.MT8855
 Imports Rendalor.SELNOVAN.MT8855x.BlueAudio
 Imports Rendalor.SELNOVAN.MT8855x.BlueAudio.UserInterfaceBase
-Imports Rendalor.SELNOVAN.QualityAudio.Pesq
 
 
 Partial Class MainForm

@@ -2,10 +2,7 @@ Option Strict On
 Option Explicit On
 
 Imports System.IO
-Imports Rendalor.SELNOVAN.MT8855x.TestSet.MT8855
 Imports Rendalor.SELNOVAN.MT8855x.BlueAudio.UserInterfaceBase
-Imports Rendalor.SELNOVAN.MT8855x.BlueAudio.Instrumentation
-Imports Rendalor.SELNOVAN.MT8855x.BlueAudio.PasskeyDatabase
 
 Partial Public Class MainForm
     ''' <summary>

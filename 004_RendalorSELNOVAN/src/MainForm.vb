@@ -4,7 +4,6 @@ Imports System.Runtime.InteropServices
 Imports System.Threading
 Imports Rendalor.SELNOVAN.MT8855x
 Imports Rendalor.SELNOVAN.MT8855x.BlueAudio.UserInterfaceBase
-Imports Rendalor.SELNOVAN.MT8855x.TestSet.MT8855
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class MainForm
@@ -166,7 +165,6 @@ Partial Public Class MainForm
   Public Const WM_DEVICECHANGE As Integer = &H219
 
   ' Instance Fields.
-  Private mLoadComplete As Boolean
 
   ' Used to track configuration information so unneeded change events that
   ' cause lots of unnecessary processing aren't performed.
@@ -234,21 +232,6 @@ Partial Public Class MainForm
   ' Wait form related Fields.
   Private mWaitFormThread As System.Threading.Thread
   Private mWaitOver As Boolean
-  Private mWaitTxt As String
-
-  ' Graph Windows Visible State
-  Private mFftFormVisibleState As Boolean
-  Private mFreqRespFormVisibleState As Boolean
-  Private mTHDNvsFreqFormVisibleState As Boolean
-  Private mTHDNvsLevelFormVisibleState As Boolean
-  Private mNumericFormVisibleState As Boolean
-  Private mAudioFormVisibleState As Boolean
-
-  ' Keeps track of what Bluetooth connection state the Bluetooth Chipset is in.
-  Private mBluetoothConnectionState As BluetoothConnectionState
-
-  ' Indicates if the Bluetooth Non-Signaling Pass-Through measurement mode is calibrated.
-  Private mBluetoothPassThroughIsCalibrated As Boolean
 
   ' Events raised by the application.
 #Region " MainForm Events "
@@ -257,102 +240,75 @@ Partial Public Class MainForm
   ''' In Visual Basic, RaiseEvent on an event with no handlers does nothing, so these events can be
   ''' raised before any listener is attached without a null check.
   ''' </summary>
-  Public Event ActiveTestSetChangedUpdated(ByVal testSetConfiguration As TestSetConfiguration)
-  Public Event AutomatedCalibrationStartRequested(ByVal rfReferenceLoss As Double)
-  Public Event AutomatedCalibrationStopRequested()
-  Public Event DatabaseDisplayReport(ByVal reportType As ReportInfo)
-  Public Event DatabaseStatus(ByVal status As Boolean)
-  Public Event DatabaseQueryUpdated(ByVal dbQuery As DatabaseQuery)
-  Public Event DisplayFirmwareLoader()
-  Public Event BluetoothConfigurationUpdated(ByVal bluetoothConfigData As BluetoothConfiguration)
-  Public Event BluetoothConnectionEnableUpdated(ByVal enabled As Boolean)
-  Public Event SystemModeUpdated(ByVal systemMode As SystemMode)
-  Public Event BluetoothConnectionRequested(
-          ByVal bluetoothAddress As String,
-          ByVal bluetoothPin As String,
-          ByVal profileConfiguration As BluetoothProfileConfiguration)
+  Public Event DatabaseStatus As DatabaseStatusEventHandler
+  Public Event DatabaseQueryUpdated As DatabaseQueryUpdatedEventHandler
+  Public Event DisplayFirmwareLoader As DisplayFirmwareLoaderEventHandler
+  Public Event BluetoothConfigurationUpdated As BluetoothConfigurationUpdatedEventHandler
+  Public Event BluetoothConnectionEnableUpdated As BluetoothConnectionEnableUpdatedEventHandler
+  Public Event SystemModeUpdated As SystemModeUpdatedEventHandler
+  Public Event BluetoothConnectionRequested As BluetoothConnectionRequestedEventHandler
 
-  Public Event BluetoothConnectionHistoryRequested()
+  Public Event BluetoothConnectionHistoryRequested As BluetoothConnectionHistoryRequestedEventHandler
 
-  Public Event BluetoothDisconnectionRequested()
-  Public Event BluetoothInquiryRequested()
-  Public Event BluetoothInquiryCancelRequested()
-  Public Event BluetoothProfileConfigurationUpdated(ByVal bluetoothProfileConfigData As BluetoothProfileConfiguration)
-  Public Event CalibrationDataRequested()
-  Public Event CalibrationDataUpdated(ByVal calibrationData As CalibrationData)
-  Public Event CloseRequested()
-  Public Event CheckForTestSets()
-  Public Event DatabaseFileLoadRequested(
-          ByVal filePath As String,
-          ByVal filename As String)
+  Public Event BluetoothDisconnectionRequested As BluetoothDisconnectionRequestedEventHandler
+  Public Event BluetoothInquiryRequested As BluetoothInquiryRequestedEventHandler
+  Public Event BluetoothInquiryCancelRequested As BluetoothInquiryCancelRequestedEventHandler
+  Public Event BluetoothProfileConfigurationUpdated As BluetoothProfileConfigurationUpdatedEventHandler
+  Public Event CalibrationDataRequested As CalibrationDataRequestedEventHandler
+  Public Event CalibrationDataUpdated As CalibrationDataUpdatedEventHandler
+  Public Event CloseRequested As CloseRequestedEventHandler
+  Public Event CheckForTestSets As CheckForTestSetsEventHandler
+  Public Event DatabaseFileLoadRequested As DatabaseFileLoadRequestedEventHandler
 
-  Public Event DatabaseFileNameRequested()
-  Public Event DutMicrophoneLevelUpdated(ByVal currentInputLevel As Double, ByVal currentFrequency As Double)
-  Public Event DutSpeakerLevelUpdated(ByVal speakerInputLevel As Double, ByVal speakerOutputLevel As Double)
-  Public Event ExportResultsRequested(ByVal filePath As String)
-  Public Event FileLoadRequested(
-          ByVal filePath As String,
-          ByVal filename As String,
-          ByVal loadType As LoadTestPlanFileType)
+  Public Event DatabaseFileNameRequested As DatabaseFileNameRequestedEventHandler
+  Public Event DutMicrophoneLevelUpdated As DutMicrophoneLevelUpdatedEventHandler
+  Public Event DutSpeakerLevelUpdated As DutSpeakerLevelUpdatedEventHandler
+  Public Event ExportResultsRequested As ExportResultsRequestedEventHandler
+  Public Event FileLoadRequested As FileLoadRequestedEventHandler
 
-  Public Event FileSaveRequested(
-          ByVal filePath As String,
-          ByVal currentFilePath As String,
-          ByVal filename As String)
+  Public Event FileSaveRequested As FileSaveRequestedEventHandler
 
-  Public Event FrequencyResponseMeasurementReferenceDataFileSaveRequested(
-          ByVal filePath As String,
-          ByVal currentFilePath As String,
-          ByVal fileName As String)
+  Public Event FrequencyResponseMeasurementReferenceDataFileSaveRequested As FrequencyResponseMeasurementReferenceDataFileSaveRequestedEventHandler
 
-  Public Event FrequencyResponseMeasurementReferenceDataFileLoadRequested(
-    ByVal filePath As String,
-    ByVal fileName As String)
+  Public Event FrequencyResponseMeasurementReferenceDataFileLoadRequested As FrequencyResponseMeasurementReferenceDataFileLoadRequestedEventHandler
 
-  Public Event SpeakerCalDataFileSaveRequested(
-    ByVal filePath As String,
-    ByVal currentFilePath As String,
-    ByVal fileName As String)
+  Public Event SpeakerCalDataFileSaveRequested As SpeakerCalDataFileSaveRequestedEventHandler
 
-  Public Event MeasurementConfigurationUpdated(ByVal configData As MeasurementConfiguration)
-  Public Event MeasurementModeChangeRequested(ByVal measurementMode As MeasurementMode)
-  Public Event PresetInstrumentRequested()
-  Public Event RescanInstrumentsRequested()
-  Public Event SendAtCommandRequested(ByVal atCommand As String)
-  Public Event TestCaseLoopCounterUpdated(ByVal counter As Integer)
-  Public Event TestPlanAddTestCaseRequested()
-  Public Event TestPlanDuplicateTestCaseRequested()
-  Public Event TestPlanEditTestCaseRequested()
-  Public Event TestPlanEditTestPlanRequested()
-  Public Event TestPlanRemoveTestCaseRequested()
-  Public Event TestSequenceExecutionStateChangeRequested(ByVal newExecutionState As ExecutionState)
-  Public Event PassThroughCalibrationRequested(ByVal action As TestSetCommandId, ByVal rfReferenceLoss As Double)
-  Public Event TestSetConfigurationUpdated(ByVal testSetConfiguration As TestSetConfiguration, ByVal resetRequired As Boolean)
-  Public Event TestSetLcdContrastUpdateRequested(ByVal direction As TestSet.TestSetCommandId)
-  Public Event TestSetMonitorLevelUpdated(ByVal testSetMonitorLevel As Double)
-  Public Event TestSetOutputLevelUpdated(ByVal testSetOutputLevel As Double)
-  ''' <summary>
-  ''' lparam arrives as a raw IntPtr, so a handler has to marshal whatever it points at itself. The
-  ''' event does no decoding of its own.
-  ''' </summary>
-  Public Event USBDeviceChange(ByVal sender As Object, ByVal lparam As IntPtr)
-  Public Event LogControlRequested(ByVal enable As Boolean)
-  Public Event StartAutomaticPesqCalibration(ByVal rfReferenceLoss As Double)
-  Public Event StartManualPesqCalibration()
-  Public Event SaveAutomaticPesqCalibration(ByVal rfReferenceLoss As Double)
-  Public Event SaveManualPesqCalibration()
+  Public Event MeasurementConfigurationUpdated As MeasurementConfigurationUpdatedEventHandler
+  Public Event MeasurementModeChangeRequested As MeasurementModeChangeRequestedEventHandler
+  Public Event PresetInstrumentRequested As PresetInstrumentRequestedEventHandler
+  Public Event RescanInstrumentsRequested As RescanInstrumentsRequestedEventHandler
+  Public Event SendAtCommandRequested As SendAtCommandRequestedEventHandler
+  Public Event TestCaseLoopCounterUpdated As TestCaseLoopCounterUpdatedEventHandler
+  Public Event TestPlanAddTestCaseRequested As TestPlanAddTestCaseRequestedEventHandler
+  Public Event TestPlanDuplicateTestCaseRequested As TestPlanDuplicateTestCaseRequestedEventHandler
+  Public Event TestPlanEditTestCaseRequested As TestPlanEditTestCaseRequestedEventHandler
+  Public Event TestPlanEditTestPlanRequested As TestPlanEditTestPlanRequestedEventHandler
+  Public Event TestPlanRemoveTestCaseRequested As TestPlanRemoveTestCaseRequestedEventHandler
+  Public Event TestSequenceExecutionStateChangeRequested As TestSequenceExecutionStateChangeRequestedEventHandler
+  Public Event PassThroughCalibrationRequested As PassThroughCalibrationRequestedEventHandler
+  Public Event TestSetConfigurationUpdated As TestSetConfigurationUpdatedEventHandler
+  Public Event TestSetLcdContrastUpdateRequested As TestSetLcdContrastUpdateRequestedEventHandler
+  Public Event TestSetMonitorLevelUpdated As TestSetMonitorLevelUpdatedEventHandler
+  Public Event TestSetOutputLevelUpdated As TestSetOutputLevelUpdatedEventHandler
+  Public Event USBDeviceChange As USBDeviceChangeEventHandler
+  Public Event LogControlRequested As LogControlRequestedEventHandler
+  Public Event StartAutomaticPesqCalibration As StartAutomaticPesqCalibrationEventHandler
+  Public Event StartManualPesqCalibration As StartManualPesqCalibrationEventHandler
+  Public Event SaveAutomaticPesqCalibration As SaveAutomaticPesqCalibrationEventHandler
+  Public Event SaveManualPesqCalibration As SaveManualPesqCalibrationEventHandler
 
   'Enable Option Form callback
-  Public Event EnableOptionRequested(ByVal lVendorOptionText As List(Of String))
+  Public Event EnableOptionRequested As EnableOptionRequestedEventHandler
 
   'Disable Option Form callback
-  Public Event DisableOptionRequested(ByVal vendorOptionText As String)
+  Public Event DisableOptionRequested As DisableOptionRequestedEventHandler
 
   'Disable All Options callback
-  Public Event DisableAllOptionsRequested()
+  Public Event DisableAllOptionsRequested As DisableAllOptionsRequestedEventHandler
 
   'CurrentEnabledOptionsRequested callback
-  Public Event CurrentEnabledOptionsRequested(ByVal lVendorOption As List(Of String))
+  Public Event CurrentEnabledOptionsRequested As CurrentEnabledOptionsRequestedEventHandler
 
 #End Region
 

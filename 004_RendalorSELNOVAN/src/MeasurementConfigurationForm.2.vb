@@ -4,7 +4,6 @@ Option Infer On
 
 Imports System.Text
 Imports Rendalor.SELNOVAN.MT8855x.BlueAudio.UserInterfaceBase
-Imports Rendalor.SELNOVAN.MT8855x.TestSet.MT8855
 Imports Rendalor.SELNOVAN.UIControls.Tables
 
 Partial Public Class MeasurementConfigurationForm

@@ -9,7 +9,6 @@ Imports System.IO
 Imports Rendalor.SELNOVAN.MT8855x.BlueAudio
 Imports Rendalor.SELNOVAN.MT8855x.TestSet.MT8855
 Imports Rendalor.SELNOVAN.UIControls.Tables
-Imports Graphs
 Imports System.Text
 Imports System.Runtime.InteropServices
 

@@ -3,7 +3,6 @@ Imports System.Drawing
 Imports Rendalor.SELNOVAN.UIControls.Tables
 Imports System.Windows.Forms
 Imports Rendalor.SELNOVAN.MT8855x.TestSet
-Imports Rendalor.SELNOVAN.MT8855x.TestSet.MT8855
 
 Partial Public Class MeasurementConfigurationForm
     Inherits System.Windows.Forms.Form

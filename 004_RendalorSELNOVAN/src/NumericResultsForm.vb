@@ -2,7 +2,6 @@ Option Explicit On
 Option Strict On
 
 Imports Rendalor.SELNOVAN.MT8855x.BlueAudio.UserInterfaceBase
-Imports Rendalor.SELNOVAN.MT8855x.TestSet.MT8855
 Imports System.Text
 
 Public Class NumericResultsForm

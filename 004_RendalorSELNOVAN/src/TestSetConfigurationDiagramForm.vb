@@ -2,7 +2,6 @@ Imports System.Resources
 Imports System.Reflection
 
 Imports Rendalor.SELNOVAN.MT8855x.BlueAudio.UserInterfaceBase
-Imports Rendalor.SELNOVAN.MT8855x.TestSet.MT8855
 
 ''' <summary>
 ''' Shows one wiring diagram chosen from the profile, role, RF path and audio routing given to the

@@ -1,4 +1,3 @@
-Imports Rendalor.SELNOVAN.MT8855x.TestSet.MT8855
 Imports Rendalor.SELNOVAN.MT8855x.BlueAudio.UserInterfaceBase
 
 Public Class TestSetConfigurationForm

@@ -255,6 +255,7 @@ Public Class PerformInquiryTCUnit
 
             Case MT8855.BluetoothInquiryStatus.Completed
                 GetDeviceInfo()
+                mInquiryComplete = True
 
             Case MT8855.BluetoothInquiryStatus.DeviceFound
                 GetDeviceInfo()

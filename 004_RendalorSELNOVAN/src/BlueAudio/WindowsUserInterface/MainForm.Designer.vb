@@ -1,32 +1,5 @@
-Namespace BlueAudio.WindowsUserInterface
 Partial Class MainForm
     Inherits System.Windows.Forms.Form
-
-#Region "Windows Form Designer generated code "
-    Friend WithEvents MT8855AManualMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents LookForTestSetsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents FileOpenAutoTestToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents OpenFileToolStripSplitButton As System.Windows.Forms.ToolStripSplitButton
-    Friend WithEvents OpenManualTestToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents OpenAutoTestToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents AllResultsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents NumericResultsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents FFTMeasurementToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents FrequencyResponseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents THDNVsFrequencyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents THDNVsLevelToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents PassThroughModePanel As Windows.Forms.Panel
-    Friend WithEvents PassThroughModeInfoLabel As Windows.Forms.Label
-    Friend WithEvents CalibrateToolStripButton As System.Windows.Forms.ToolStripButton
-    Friend WithEvents PesqCalibrationToolStripButton As Windows.Forms.ToolStripButton
-    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents PesqCalToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents OptionControlToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents EnableOptionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents DisableOptionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents DisableAllOptionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-#End Region
 
     Private mLoadComplete As Boolean = False
     Private mWaitTxt As String = ""
@@ -153,4 +126,3 @@ Partial Class MainForm
         FileOpenAutoTestToolStripMenuItem.Enabled = Not mMeasurementControlForm.PassThroughEnabled
     End Sub
 End Class
-End Namespace

@@ -901,7 +901,7 @@ Namespace UIControls.Tables
         ''' Returns a table cell sitting at index index in the CellList property.
         ''' </summary>
         ''' <param name="index">Index of the cell</param>
-        Public ReadOnly Property RowCell(ByVal index As Integer) As TableCell
+        Default Public ReadOnly Property RowCell(ByVal index As Integer) As TableCell
             Get
                 Return mCellList.Item(index)
             End Get
@@ -1207,6 +1207,7 @@ Namespace UIControls.Tables
             Dim currentValue As [Enum]
             Dim selectedIndex As Integer
             Dim valueText As String
+            Dim previousText As String = Nothing
 
             mPanel = New Panel
             ' A value of -1 leaves the combo with no selection when the name of valueType is not
@@ -1224,6 +1225,9 @@ Namespace UIControls.Tables
             ' table.
             For Each currentValue In System.Enum.GetValues(valueType.GetType)
                 valueText = currentValue.ToString
+                ' Names sharing one value give the same text; each value is listed once.
+                If valueText = previousText Then Continue For
+                previousText = valueText
 
                 If enumDictionary Is Nothing Then
                     comboObj.Items.Add(valueText)

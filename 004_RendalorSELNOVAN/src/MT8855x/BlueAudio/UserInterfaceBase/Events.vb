@@ -3,7 +3,8 @@ Option Explicit On
 
 Imports Rendalor.SELNOVAN.MT8855x
 
-Namespace MT8855x.BlueAudio.UserInterfaceBase
+Namespace MT8855x.BlueAudio
+Partial Public Class UserInterfaceBase
 
     ''' <summary>
     ''' Represents event arguments that contains details regarding change in system mode options.
@@ -147,6 +148,12 @@ Namespace MT8855x.BlueAudio.UserInterfaceBase
             UseDefaultSettings
             CopyFromManualTestSettings
             CopyToManualTestSettings
+            ' The application's names for the same operations.
+            ChangeName = RenameTestCase
+            ConfigurationSave = SetToCustomSettings
+            Enable = UseDefaultSettings
+            ConfigurationReset = CopyFromManualTestSettings
+            ConfigurationCopyFromInstrument = CopyToManualTestSettings
         End Enum
 
     End Class
@@ -211,6 +218,10 @@ Namespace MT8855x.BlueAudio.UserInterfaceBase
             RenameTestPlan
             SetUpdateDatabaseOption
             SetGenerateReportOption
+            NewFile = CreateNewTestPlan
+            RenamePlan = RenameTestPlan
+            UpdateDatabase = SetUpdateDatabaseOption
+            CreateReport = SetGenerateReportOption
         End Enum
 
     End Class
@@ -255,4 +266,5 @@ Namespace MT8855x.BlueAudio.UserInterfaceBase
 
     End Class
 
+End Class
 End Namespace

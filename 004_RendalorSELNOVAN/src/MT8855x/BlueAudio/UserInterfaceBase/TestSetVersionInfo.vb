@@ -1,4 +1,5 @@
-Namespace MT8855x.BlueAudio.UserInterfaceBase
+Namespace MT8855x.BlueAudio
+Partial Public Class UserInterfaceBase
 
     ''' <summary>
     ''' Version details fixed at construction and exposed only through read-only properties. The
@@ -79,4 +80,5 @@ Namespace MT8855x.BlueAudio.UserInterfaceBase
 
     End Class
 
+End Class
 End Namespace

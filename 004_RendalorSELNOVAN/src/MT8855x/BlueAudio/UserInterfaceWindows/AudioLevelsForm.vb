@@ -1,6 +1,5 @@
 Imports System.ComponentModel
 Imports System.ComponentModel.Design
-Imports Rendalor.SELNOVAN.MT8855x.TestSet.MT8855
 Imports Rendalor.SELNOVAN.MT8855x.BlueAudio.UserInterfaceBase
 
 Namespace MT8855x.BlueAudio.UserInterfaceWindows

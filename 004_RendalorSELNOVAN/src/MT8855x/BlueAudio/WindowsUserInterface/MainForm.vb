@@ -1,49 +1,7 @@
 Imports Rendalor.SELNOVAN.MT8855x.BlueAudio.UserInterfaceBase
-Imports Rendalor.SELNOVAN.MT8855x.TestSet.MT8855
 
-Namespace MT8855x.BlueAudio.WindowsUserInterface
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
-
-    Private mTestSetConfiguration As TestSetConfiguration
-    Private mMeasurementControlForm As MeasurementControlForm
-    Private mAudioLevelsForm As AudioLevelsForm
-    Private mDebugLogControl As LogControlForm
-    Private mFFTMeasurementResultForm As GraphicalMeasurementResultForm
-    Private mFrequencyResponseMeasurementResultForm As GraphicalMeasurementResultForm
-    Private mThdPlusNvsLevelMeasurementResultForm As GraphicalMeasurementResultForm
-    Private mThdPlusNvsFrequencyMeasurementResultForm As GraphicalMeasurementResultForm
-    ''' <summary>
-    ''' The last mode applied. A call with a different mode triggers dialog reconfiguration.
-    ''' </summary>
-    Private mMeasurementMode As MeasurementMode
-    ''' <summary>
-    ''' Set to True each time the dialog is configured for a measurement mode.
-    ''' </summary>
-    Private mGeneralDialogUpdateAllowed As Boolean
-    ''' <summary>
-    ''' Cleared whenever the dialog is configured for the current mode. While it is set and
-    ''' pass-through is off, that configuration stays pending.
-    ''' </summary>
-    Private mDialogConfigRequired As Boolean
-    ''' <summary>
-    ''' Not Nothing while a wait-form thread started by DisplayWaitMessage has not yet been joined.
-    ''' </summary>
-    Private mWaitFormThread As System.Threading.Thread
-    ''' <summary>
-    ''' Cleared when a wait message is shown and set by RemoveWaitMessage before it joins the wait
-    ''' thread.
-    ''' </summary>
-    Private mWaitOver As Boolean
-    Private mWaitTxt As String
-
-    Friend WithEvents DisplayDatabaseQueryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents RunContinuousToolStripButton As System.Windows.Forms.ToolStripButton
-    Friend WithEvents RunOnceToolStripButton As System.Windows.Forms.ToolStripButton
-    Friend WithEvents StopToolStripButton As System.Windows.Forms.ToolStripButton
-    Friend WithEvents MT8855ALcdSettingsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents MT8855AFirmwareUpdateToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents CalibrateToolStripButton As System.Windows.Forms.ToolStripButton
 
     ''' <summary>
     ''' Sets the toolbar buttons, menus and child forms to match the measurement mode, the execution
@@ -343,4 +301,3 @@ Partial Public Class MainForm
     Public Delegate Sub delCheckForTestSets()
 
 End Class
-End Namespace

@@ -36,6 +36,12 @@ Namespace MT8855x.TestSet.BlueAudio
                 GetLogCommand = 3
                 ClearLogCommand = 4
                 DebugCommand = 5
+                ' The application's names for the same commands; SetFilter sets the filter alone.
+                GetStatus = ReadStateAndFilter
+                SetStatus = SetStateAndFilter
+                GetData = GetLogCommand
+                ClearData = ClearLogCommand
+                SetFilter = 6
             End Enum
 
             Private mCmd As LogControlCmd

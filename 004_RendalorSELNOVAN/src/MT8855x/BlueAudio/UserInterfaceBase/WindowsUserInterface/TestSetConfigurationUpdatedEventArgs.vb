@@ -1,4 +1,4 @@
-Namespace MT8855x.BlueAudio.UserInterfaceBase.WindowsUserInterface
+Namespace MT8855x.BlueAudio.WindowsUserInterface
     ''' <summary>
     ''' Carries a configuration to handlers. TestCaseIndex and ValidationFailed are writable so a
     ''' handler can set them on the same instance the raiser holds.

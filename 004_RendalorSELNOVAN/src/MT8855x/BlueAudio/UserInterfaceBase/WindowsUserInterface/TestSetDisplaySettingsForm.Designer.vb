@@ -1,4 +1,4 @@
-Namespace MT8855x.BlueAudio.UserInterfaceBase.WindowsUserInterface
+Namespace MT8855x.BlueAudio.WindowsUserInterface
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class TestSetDisplaySettingsForm
     Inherits System.Windows.Forms.Form

@@ -1,4 +1,4 @@
-Namespace MT8855x.BlueAudio.UserInterfaceBase.WindowsUserInterface
+Namespace MT8855x.BlueAudio.WindowsUserInterface
 Public Class TestSetDisplaySettingsForm
     Private mLcdContrast As Integer
 

@@ -1,7 +1,7 @@
 Imports System.Text
 Imports System.Text.RegularExpressions
 
-Namespace MT8855x.BlueAudio.UserInterfaceBase.WindowsUserInterface
+Namespace MT8855x.BlueAudio.WindowsUserInterface
 
     ''' <summary>
     ''' Stateless helpers for text box entry. Each KeyPress validator accepts partial input while
