@@ -941,6 +941,7 @@ Partial Class MainForm
     Loop Until (closeform = True)
 
     waitFormInst.UseWaitCursor = False
+    waitFormInst.Hide()
   End Sub
 #End Region
 
