@@ -73,6 +73,14 @@ Partial Public Class MainForm
     RaiseEvent USBDeviceChange(Me, e)
   End Sub
 
+  ''' <summary>
+  ''' Hands the device change notifications that Windows sends to this window on to OnDeviceChange.
+  ''' </summary>
+  Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
+    If m.Msg = WM_DEVICECHANGE Then OnDeviceChange(m)
+    MyBase.WndProc(m)
+  End Sub
+
   Protected Sub OnDutSpeakerLevelUpdated(ByVal e As AudioLevelUpdatedEventArgs)
     RaiseEvent DutSpeakerLevelUpdated(Me, e)
   End Sub

@@ -151,13 +151,11 @@ Namespace Rendalor.SELNOVAN.MT8855x.TestSet
     End Enum
 
     Public Enum TestSequenceExecutionState
-      Idle = 0 : None = 0 : Off = 0 : Done = 0 : Stopped = 0
+      Idle = 0 : None = 0 : Off = 0 : Stopped = 0
       [Single] = 1 : SingleRun = 1 : RunOnce = 1
-      Continuous = 2 : ContinuousRun = 2
-      Running = 3 : Active = 3 : [On] = 3 : Started = 3
+      Continuous = 2 : ContinuousRun = 2 : Running = 2 : Active = 2 : [On] = 2 : Started = 2
       Finding = 4
-      DisableStartButton = 5
-      Failed = 6
+      DisableStartButton = 5 : Done = 5 : Failed = 5
       waveformTransfer = 7
     End Enum
 

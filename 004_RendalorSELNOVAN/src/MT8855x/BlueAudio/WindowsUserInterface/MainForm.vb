@@ -71,9 +71,9 @@ Partial Public Class MainForm
             ' False.
             Select Case executionState
                 Case TestSequenceExecutionState.Idle
-                    measurementInProgress = False
-                Case TestSequenceExecutionState.Active
                     measurementInProgress = True
+                Case TestSequenceExecutionState.Active
+                    measurementInProgress = False
             End Select
             If mMeasurementControlForm.PassThroughEnabled = True Then
                 RunOnceToolStripButton.Visible = False
