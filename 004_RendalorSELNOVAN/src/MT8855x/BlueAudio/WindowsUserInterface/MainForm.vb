@@ -67,8 +67,8 @@ Partial Public Class MainForm
                 End If
             End If
         Else
-            ' Any state other than Idle or Active leaves measurementInProgress at its default of
-            ' False.
+            ' The flag is used below as "the run controls are free": True only when Idle (ready
+            ' to start); Active and every other state leave it False.
             Select Case executionState
                 Case TestSequenceExecutionState.Idle
                     measurementInProgress = True
