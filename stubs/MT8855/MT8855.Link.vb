@@ -230,10 +230,12 @@ Namespace Rendalor.SELNOVAN.MT8855x.TestSet
       End Get
     End Property
 
-    ''' <summary>Starts connecting to the DUT at address with the configured profile; the outcome comes as BluetoothConnectionUpdate.</summary>
+    ''' <summary>Starts connecting to the DUT at address (empty: the configured DUT address) with the configured profile; the
+    ''' outcome comes as BluetoothConnectionUpdate.</summary>
     Public Function ConnectToDut(ByVal address As BluetoothAddress, ByVal friendlyName As String) As StatusCode
       If Not LinkReady("ConnectToDut") Then Return StatusCode.NoTestSet
       If Not Current.bluetoothConfig.bluetoothConnectionEnabled Then Return StatusCode.ActionFailed
+      If address.Equals(New BluetoothAddress()) Then address = Current.bluetoothConfig.dutAddress
       Dim info As DutBluetoothInfo
       info.address = address : info.friendlyName = friendlyName : info.IsValid = True
       Dim d As SimulatedDut = Array.Find(Duts, Function(x) x.Info.address.ToString() = address.ToString())
