@@ -101,10 +101,11 @@ Partial Public Class Convert
         Dim mt8855TestSetConfiguration As New TestSetConfiguration
         Dim status As StatusCode
 
-        ' Name and Enabled are written before any section is checked. They stay changed even
-        ' if a later step returns Failed.
+        ' Name, Enabled and LoopCounter are written before any section is checked. They stay
+        ' changed even if a later step returns Failed.
         autoTestCaseConfiguration.Name = uiTestCaseConfiguration.name
         autoTestCaseConfiguration.Enabled = uiTestCaseConfiguration.enabled
+        autoTestCaseConfiguration.LoopCounter = uiTestCaseConfiguration.LoopCounter
 
         'Set Bluetooth Configuration
         If Convert.UiToMt8855BluetoothConfiguration(uiTestCaseConfiguration.bluetoothConfiguration, mt8855BluetoothConfiguration, invalidList) = Convert.ConversionStatus.Failed Then
@@ -544,11 +545,11 @@ Partial Public Class Convert
         Dim result As Convert.ConversionStatus = Convert.ConversionStatus.Success
 
         Try
-            ' Both dates are parsed with the current culture. If FromDate parses but ToDate
+            ' Both dates are parsed as day/month/year. If FromDate parses but ToDate
             ' does not, dbCfg keeps the new FromDate. Only one invalid entry is added for
             ' either failure.
-            dbCfg.FromDate = System.Convert.ToDateTime(uiCfg.FromDate)
-            dbCfg.ToDate = System.Convert.ToDateTime(uiCfg.ToDate)
+            dbCfg.FromDate = System.Convert.ToDateTime(uiCfg.FromDate, Globalization.CultureInfo.GetCultureInfo("en-GB"))
+            dbCfg.ToDate = System.Convert.ToDateTime(uiCfg.ToDate, Globalization.CultureInfo.GetCultureInfo("en-GB"))
         Catch ex As Exception
             invalidList.Add(New InvalidSettingInfo(SettingsId.PairingPinLength, SettingsStatusCode.OutOfRange, Nothing, Nothing))
 

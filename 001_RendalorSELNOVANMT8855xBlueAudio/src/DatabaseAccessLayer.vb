@@ -82,6 +82,7 @@ Public Class DatabaseAccessLayer
             Catch e As Exception
 
                 mFilename = Nothing
+                mDB = Nothing
                 Throw New Exception("Unable to open the new database file", e)
             Finally
                 ' Results from the previous file are dropped, whether or not the new file opened,

@@ -130,7 +130,7 @@ Public Class InstrumentControl
             mUserInterface.UpdateActiveTestSetList(mTestSetContainer.ActiveTestSet.ModelSerialName, _
                                                    mTestSetContainer.TestSetNames)
             mBlueAudioStatus.RefreshUIActiveConfiguration(True)
-            mBlueAudioStatus.UpdateBlueAudioStatus()
+            mBlueAudioStatus.UpdateBlueAudioStatus(TestSet.MT8855.TestSequenceExecutionState.Idle)
             If updatePresetState = True Then
                 ' This only runs when updatePresetState was set, either by a start-up scan that
                 ' found nothing or by a switch away from the dummy set.

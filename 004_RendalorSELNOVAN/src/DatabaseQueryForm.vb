@@ -254,7 +254,7 @@ Public Class DatabaseQueryForm
         Dim m As Match
 
         ' Check the syntax of the date...
-        valid = valid And Date.TryParse(FromDateTextBox.Text, Nothing)
+        valid = valid And Date.TryParse(FromDateTextBox.Text, Globalization.CultureInfo.GetCultureInfo("en-GB"), Globalization.DateTimeStyles.None, Nothing)
 
         ' Check the format of the date..
         m = Regex.Match(FromDateTextBox.Text, "^([0-9]|[12][0-9]|3[01])[/.]([0-9]|1[012])[/.](19|20)\d\d$")
@@ -274,7 +274,7 @@ Public Class DatabaseQueryForm
         Dim m As Match
 
         ' Check the syntax of the date...
-        valid = valid And Date.TryParse(ToDateTextBox.Text, Nothing)
+        valid = valid And Date.TryParse(ToDateTextBox.Text, Globalization.CultureInfo.GetCultureInfo("en-GB"), Globalization.DateTimeStyles.None, Nothing)
 
         ' Check the format of the date..
         m = Regex.Match(ToDateTextBox.Text, "^([0-9]|[12][0-9]|3[01])[/.]([0-9]|1[012])[/.](19|20)\d\d$")

@@ -6,10 +6,9 @@ Namespace Rendalor.SELNOVAN.MT8855x.TestSet
     Public Enum StatusCode
       Success = 0 : OK = 0 : NoError = 0 : kOk = 0 : eStatusSUCCESS = 0
       InvalidSettingApplied = 1 : ERR_SET_INVALID_SETTINGS_STRUCTURE = 1
-      olderConfigurationFileVersion = 2 : ERR_SET_OLDER_FILE = 2
+      olderConfigurationFileVersion = 2 : ERR_SET_OLDER_FILE = 2 : WrongMinorVersion = 2
       ERR_SET_NEWER_FILE = 3
       ERR_SET_VERSION_INCOMPATIBLE = 4 : WrongMajorVersion = 4
-      WrongMinorVersion = 5
       ERR_SET_FILE_TAMPERED = 6
       FileLoadError = 7 : ERR_SYS_FILE_CORRUPT = 7 : ErrorFileCorrupt = 7
       ERR_SYS_FILE_INVALID = 8 : ErrorFileDoesNotApplyToModel = 8
@@ -121,9 +120,9 @@ Namespace Rendalor.SELNOVAN.MT8855x.TestSet
       Fail = 1 : TestFailed = 1 : FailOutOfLimits = 1
       FailHigh = 2 : FailAboveUpperLimit = 2 : LimitCheckAboveHighLimit = 2
       FailLow = 3 : FailBelowLowerLimit = 3 : LimitCheckBelowLowLimit = 3
-      Disabled = 4 : NotConfigured = 4 : LimitCheckNotPerformed = 4 : NOT_SET = 4 : MT_NO_LIMIT_AVAILABLE = 4
-      NoApplicableLimitChecks = 4 : NotApplicable = 4 : NotTested = 4 : None = 4
-      Invalid = 5 : LimitCheckError = 5 : Unknown = 5
+      Disabled = 4 : NotConfigured = 4 : LimitCheckNotPerformed = 4
+      NotApplicable = 4 : NotTested = 4 : None = 4
+      Invalid = 5 : LimitCheckError = 5 : Unknown = 5 : NoApplicableLimitChecks = 5 : NOT_SET = 5 : MT_NO_LIMIT_AVAILABLE = 5
       LimitCheckAboveLowLimit = 6
       LimitCheckBelowHighLimit = 7
     End Enum
@@ -148,6 +147,7 @@ Namespace Rendalor.SELNOVAN.MT8855x.TestSet
     Public Enum TestSetCodeStatus
       Code_None = 0
       BOOTSTRAP_SOFTWARE = 1
+      APPLICATION_SOFTWARE = 2
     End Enum
 
     Public Enum TestSequenceExecutionState

@@ -70,7 +70,7 @@ Namespace Rendalor.SELNOVAN.MT8855x.TestSet
     Private Function CanMeasure(ByVal s As InstrumentSettings) As StatusCode
       If Not mConnected Then Return StatusCode.NoTestSet
       If PassThroughModeEnabled AndAlso Not mPassThroughCalibrated Then Return StatusCode.PassThroughModeEnabled
-      If s.bluetoothConfig.bluetoothConnectionEnabled AndAlso ConnectionState <> BluetoothConnectionState.Connected Then Return StatusCode.NotConnectedToSimulator
+      If s.bluetoothConfig.bluetoothConnectionEnabled AndAlso Array.IndexOf(LinkStates, ConnectionState) < 0 Then Return StatusCode.NotConnectedToSimulator
       If s.CurrentMeasurementConfig.pesqMeasurementEnabled AndAlso Not mEnabledOptions.Contains(PesqOption) Then Return StatusCode.PesqOptionNotEnabled
       Return StatusCode.Success
     End Function
@@ -101,6 +101,7 @@ Namespace Rendalor.SELNOVAN.MT8855x.TestSet
         If Not MeasureWait(run, RoundMs(Current.CurrentMeasurementConfig)) Then Return
         Dim s As InstrumentSettings = Current
         If CanMeasure(s) <> StatusCode.Success Then Exit Do
+        If s.bluetoothConfig.bluetoothConnectionEnabled AndAlso ConnectionState <> BluetoothConnectionState.Connected Then Continue Do
         Dim results As New Dictionary(Of Type, Object), raise As New List(Of Action)
         MeasureRound(s, averages, rnd, results, raise)
         round += 1

@@ -199,6 +199,7 @@ Namespace Rendalor.SELNOVAN.MT8855x.TestSet
     Public Function GetCodeType(ByVal serial As String, ByRef code As TestSetCodeStatus) As StatusCode
       code = TestSetCodeStatus.Code_None
       If Array.IndexOf(UnitSerials(), serial) < 0 Then Return StatusCode.NoTestSet
+      code = TestSetCodeStatus.APPLICATION_SOFTWARE
       Return StatusCode.Success
     End Function
 

@@ -15,12 +15,31 @@ Public Class BlueAudioTests
 
   Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
-  Friend Shared Function StartProgram() As Form
+  ''' <summary>
+  ''' Starts the program as Sub Main does; unless told to keep the session it starts from, its test set is then preset,
+  ''' whatever the tests before left on it.
+  ''' </summary>
+  Friend Shared Function StartProgram(Optional ByVal preset As Boolean = True) As Form
+    ' One program at a time, as in a process of its own: the container's events no longer reach the programs earlier
+    ' tests started (a closed one would throw before the new one is called; under Mono their wait windows would race).
+    For Each handlers As FieldInfo In GetType(TestSetContainer).GetFields(Flags)
+      If GetType([Delegate]).IsAssignableFrom(handlers.FieldType) Then handlers.SetValue(TestSetContainer.GetSingleInstance(), Nothing)
+    Next
+    ' The units are opened again on this test's thread, whose message loop their events are posted to (as Application.Run
+    ' would have it; a window closed by an earlier test can leave the thread without that context).
+    If Not TypeOf Threading.SynchronizationContext.Current Is WindowsFormsSynchronizationContext Then
+      Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+    End If
+    TestSetContainer.GetSingleInstance().RemoveAll()
     Dim program As New Rendalor.SELNOVAN.MT8855x.BlueAudio.BlueAudio("Tests")
     Dim ui As UserInterface = CType(GetType(Rendalor.SELNOVAN.MT8855x.BlueAudio.BlueAudio).GetField("mUserInterface", Flags).GetValue(program), UserInterface)
     Dim window As Form = ui.MainForm
     ' What the main window's Load does: look for the attached test sets.
     Raise(window, "OnCheckForTestSets")
+    If preset AndAlso TestSetContainer.GetSingleInstance().ActiveTestSet.TestSetConnected Then
+      TestSetContainer.GetSingleInstance().ActiveTestSet.Preset()
+      Raise(window, "OnCheckForTestSets")
+    End If
     Return window
   End Function
 

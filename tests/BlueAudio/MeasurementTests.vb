@@ -27,10 +27,7 @@ Public Class MeasurementTests
 
   ''' <summary>The program on a preset unit: analogue audio, level, THD, THD+N and SINAD on, nothing running.</summary>
   Private Shared Function Start() As Form
-    Dim window As Form = BlueAudioTests.StartProgram()
-    Unit.Preset()
-    BlueAudioTests.Raise(window, "OnCheckForTestSets")
-    Return window
+    Return BlueAudioTests.StartProgram()
   End Function
 
   ''' <summary>A private field or Friend property of o (a WithEvents control, a child window).</summary>
