@@ -17,31 +17,9 @@ Public Class AutoTestTests
   Private mTree As TreeView
   Private ReadOnly mReport As String = Path.Combine(Application.StartupPath, "AutoTestReport.xml")
 
-  ''' <summary>A field, or a control the designer declared (a property), of obj.</summary>
-  Private Shared Function Member(ByVal obj As Object, ByVal name As String) As Object
-    Dim t As Type = obj.GetType()
-    Do
-      Dim p As PropertyInfo = t.GetProperty(name, Flags Or BindingFlags.DeclaredOnly)
-      If p IsNot Nothing Then Return p.GetValue(obj)
-      Dim f As FieldInfo = t.GetField(name, Flags Or BindingFlags.DeclaredOnly)
-      If f IsNot Nothing Then Return f.GetValue(obj)
-      t = t.BaseType
-    Loop
-  End Function
-
   Private Shared Sub Invoke(ByVal obj As Object, ByVal method As String, ByVal ParamArray args As Object())
     obj.GetType().GetMethod(method, Flags).Invoke(obj, args)
   End Sub
-
-  ''' <summary>Pumps the UI thread until condition holds or seconds pass; returns the condition.</summary>
-  Private Shared Function Wait(ByVal condition As Func(Of Boolean), ByVal seconds As Double) As Boolean
-    Dim until As Date = Date.Now.AddSeconds(seconds)
-    Do Until condition() OrElse Date.Now > until
-      Application.DoEvents()
-      Threading.Thread.Sleep(20)
-    Loop
-    Return condition()
-  End Function
 
   ''' <summary>Starts BlueAudio, shows it and selects the Auto Test tab.</summary>
   Private Sub StartInAutoMode()

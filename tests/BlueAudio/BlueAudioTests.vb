@@ -71,3 +71,33 @@ Public Class BlueAudioTests
   End Sub
 
 End Class
+
+''' <summary>
+''' What the tests share to reach into the program's windows and to let its events arrive.
+''' </summary>
+Friend Module ProgramAccess
+
+  '''<summary>A field, or a control the designer declared (a property), of obj.</summary>
+  Friend Function Member(ByVal obj As Object, ByVal name As String) As Object
+    Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.DeclaredOnly
+    Dim t As Type = obj.GetType()
+    Do
+      Dim p As PropertyInfo = t.GetProperty(name, Flags)
+      If p IsNot Nothing Then Return p.GetValue(obj)
+      Dim f As FieldInfo = t.GetField(name, Flags)
+      If f IsNot Nothing Then Return f.GetValue(obj)
+      t = t.BaseType
+    Loop
+  End Function
+
+  '''<summary>Pumps the UI thread until condition holds or seconds pass; returns the condition.</summary>
+  Friend Function Wait(ByVal condition As Func(Of Boolean), ByVal seconds As Double) As Boolean
+    Dim until As Date = Date.UtcNow.AddSeconds(seconds)
+    Do Until condition() OrElse Date.UtcNow > until
+      Application.DoEvents()
+      Threading.Thread.Sleep(20)
+    Loop
+    Return condition()
+  End Function
+
+End Module

@@ -19,12 +19,6 @@ Public Class LinkOptionsLogTests
   Private Shared ReadOnly Panel As Form = CType(Member(Window, "mMeasurementControlForm"), Form)
   Private ReadOnly mUnit As MT8855 = TestSetContainer.GetSingleInstance().ActiveTestSet
 
-  Private Shared Function Member(ByVal owner As Object, ByVal name As String) As Object
-    Dim f As FieldInfo = owner.GetType().GetField(name, Flags)
-    If f IsNot Nothing Then Return f.GetValue(owner)
-    Return owner.GetType().GetProperty(name, Flags).GetValue(owner, Nothing)
-  End Function
-
   Private Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
     Return CType(parent.Controls.Find(name, True)(0), T)
   End Function
@@ -35,17 +29,6 @@ Public Class LinkOptionsLogTests
                               CType(owner, Control).Controls.Find(name, True)(0), Member(owner, name))
     target.GetType().GetMethod("OnClick", Flags, Nothing, {GetType(EventArgs)}, Nothing).Invoke(target, {EventArgs.Empty})
   End Sub
-
-  ''' <summary>Pumps the UI thread until condition holds; False after seconds.</summary>
-  Private Shared Function Wait(ByVal condition As Func(Of Boolean), ByVal seconds As Double) As Boolean
-    Dim until As Date = Date.UtcNow.AddSeconds(seconds)
-    Do Until condition()
-      If Date.UtcNow > until Then Return False
-      Application.DoEvents()
-      Threading.Thread.Sleep(20)
-    Loop
-    Return True
-  End Function
 
   ''' <summary>Runs act on the dialog of type T once the program has it open (modal).</summary>
   Private Shared Sub OnDialog(Of T As Form)(ByVal act As Action(Of T))

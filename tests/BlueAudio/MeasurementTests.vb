@@ -30,23 +30,6 @@ Public Class MeasurementTests
     Return BlueAudioTests.StartProgram()
   End Function
 
-  ''' <summary>A private field or Friend property of o (a WithEvents control, a child window).</summary>
-  Private Shared Function Member(ByVal o As Object, ByVal name As String) As Object
-    Dim p As PropertyInfo = o.GetType().GetProperty(name, Flags)
-    Return If(p IsNot Nothing, p.GetValue(o), o.GetType().GetField(name, Flags).GetValue(o))
-  End Function
-
-  ''' <summary>Pumps the UI thread until condition holds (False when it does not within seconds).</summary>
-  Private Shared Function Wait(ByVal condition As Func(Of Boolean), ByVal seconds As Double) As Boolean
-    Dim until As Date = Date.UtcNow.AddSeconds(seconds)
-    Do Until condition()
-      If Date.UtcNow > until Then Return False
-      Application.DoEvents()
-      Thread.Sleep(10)
-    Loop
-    Return True
-  End Function
-
   Private Shared Sub Run(ByVal window As Form, ByVal state As MT8855.TestSequenceExecutionState)
     BlueAudioTests.Raise(window, "OnTestSequenceExecutionStateChangeRequested", New UserInterfaceBase.TestSequenceExecutionStateChangeRequestedEventArgs(state))
   End Sub

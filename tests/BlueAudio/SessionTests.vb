@@ -22,23 +22,13 @@ Public Class SessionTests
     File.Delete(mFile)
   End Sub
 
-  ''' <summary>A field or property of the window (or its part), looked up through its base classes.</summary>
-  Private Shared Function Part(ByVal owner As Object, ByVal name As String) As Object
-    Const Flags As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly
-    Dim t As Type = owner.GetType()
-    Do Until t.GetField(name, Flags) IsNot Nothing OrElse t.GetProperty(name, Flags) IsNot Nothing
-      t = t.BaseType
-    Loop
-    Return If(t.GetField(name, Flags)?.GetValue(owner), t.GetProperty(name, Flags).GetValue(owner))
-  End Function
-
   Private Shared Sub Click(ByVal window As Form, ByVal item As String)
-    CType(Part(window, item), ToolStripItem).PerformClick()
+    CType(Member(window, item), ToolStripItem).PerformClick()
   End Sub
 
   ''' <summary>What the Measurement Control window shows as the analogue output level.</summary>
   Private Shared Function OutputLevelShown(ByVal window As Form) As String
-    Return CType(Part(Part(window, "mMeasurementControlForm"), "OutputLevelValueLabel"), Label).Text
+    Return CType(Member(Member(window, "mMeasurementControlForm"), "OutputLevelValueLabel"), Label).Text
   End Function
 
   Private Shared Sub SetLevels(ByVal testSet As MT8855, ByVal lineOutput As Single, Optional ByVal lcdContrast As Byte = 5)
@@ -113,7 +103,7 @@ Public Class SessionTests
                      Click(window, "LookForTestSetsToolStripMenuItem")
                      Assert.Equal("Rescan USB bus for MT8855A Bluetooth Audio Test Sets: Rescan complete, found 2 test sets.", boxes.Shown.Single())
                    End Using
-                   Dim list As ToolStripDropDownButton = CType(Part(window, "ActiveTestSetIdStatusDropDownList"), ToolStripDropDownButton)
+                   Dim list As ToolStripDropDownButton = CType(Member(window, "ActiveTestSetIdStatusDropDownList"), ToolStripDropDownButton)
                    Assert.Equal({"MT8855A: SIM000001", "MT8855A: SIM000002"}, list.DropDownItems.Cast(Of ToolStripItem)().Select(Function(i) i.Text))
 
                    ' The second set gets a level of its own, set behind the program's back.
