@@ -162,11 +162,17 @@ Public Class LinkOptionsLogTests
     Configure(MT8855.BluetoothDutAddressSource.Ui)
     Dim mode As ComboBox = Find(Of ComboBox)(Panel, "SystemModeComboBox")
     Dim fftWindow As ToolStripMenuItem = CType(Member(Window, "FftMeasurementResultWindowToolStripMenuItem"), ToolStripMenuItem)
+    Dim status As ToolStripStatusLabel = CType(Member(Window, "GeneralStatusLabel"), ToolStripStatusLabel)
     mode.SelectedIndex = 1
     Assert.True(mUnit.PassThroughModeEnabled)
     Assert.False(fftWindow.Enabled)
+    Assert.Equal("Status: Connected - Uncalibrated", status.Text)
+    Assert.True(Find(Of Button)(Panel, "PassThroughCalButton").Enabled)
+    Click(Panel, "PassThroughCalButton")
+    Assert.Equal("Status: Connected - Calibrated", status.Text)
     mode.SelectedIndex = 0
     Assert.False(mUnit.PassThroughModeEnabled)
+    Assert.Equal("Status: Connected", status.Text)
     Dim c As MT8855.BluetoothConfiguration
     mUnit.GetBluetoothConfiguration(c)
     Assert.True(c.bluetoothConnectionEnabled)

@@ -32,6 +32,7 @@ Namespace MT8855x.BlueAudio
             IdleBootMode
             NotConfigured = IdleBootMode
             Connected
+            BluetoothEnabled = Connected
             Connecting
             Disconnecting
             Inquiring
@@ -39,7 +40,6 @@ Namespace MT8855x.BlueAudio
             MeasuringBluetooth
             NameDiscovery
             PassThroughRunning
-            BluetoothEnabled
             Configuring
             Reconnecting
             Invalid
