@@ -90,6 +90,25 @@ Friend Module ProgramAccess
     Loop
   End Function
 
+  ''' <summary>Clicks a control or menu item of owner, as the user does.</summary>
+  Friend Sub Click(ByVal owner As Object, ByVal name As String)
+    Dim target As Object = If(TypeOf owner Is Control AndAlso CType(owner, Control).Controls.Find(name, True).Length > 0,
+                              CType(owner, Control).Controls.Find(name, True)(0), Member(owner, name))
+    target.GetType().GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {GetType(EventArgs)}, Nothing).Invoke(target, {EventArgs.Empty})
+  End Sub
+
+  ''' <summary>Runs act on the dialog of type T once the program has it open (modal).</summary>
+  Friend Sub OnDialog(Of T As Form)(ByVal act As Action(Of T))
+    Dim timer As New Timer With {.Interval = 100}
+    AddHandler timer.Tick, Sub()
+                             Dim dialog As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
+                             If dialog Is Nothing Then Return
+                             timer.Dispose()
+                             act(dialog)
+                           End Sub
+    timer.Start()
+  End Sub
+
   '''<summary>Pumps the UI thread until condition holds or seconds pass; returns the condition.</summary>
   Friend Function Wait(ByVal condition As Func(Of Boolean), ByVal seconds As Double) As Boolean
     Dim until As Date = Date.UtcNow.AddSeconds(seconds)

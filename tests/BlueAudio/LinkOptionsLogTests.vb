@@ -23,25 +23,6 @@ Public Class LinkOptionsLogTests
     Return CType(parent.Controls.Find(name, True)(0), T)
   End Function
 
-  ''' <summary>Clicks a control or menu item of owner, as the user does.</summary>
-  Private Shared Sub Click(ByVal owner As Object, ByVal name As String)
-    Dim target As Object = If(TypeOf owner Is Control AndAlso CType(owner, Control).Controls.Find(name, True).Length > 0,
-                              CType(owner, Control).Controls.Find(name, True)(0), Member(owner, name))
-    target.GetType().GetMethod("OnClick", Flags, Nothing, {GetType(EventArgs)}, Nothing).Invoke(target, {EventArgs.Empty})
-  End Sub
-
-  ''' <summary>Runs act on the dialog of type T once the program has it open (modal).</summary>
-  Private Shared Sub OnDialog(Of T As Form)(ByVal act As Action(Of T))
-    Dim timer As New Timer With {.Interval = 100}
-    AddHandler timer.Tick, Sub()
-                             Dim dialog As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
-                             If dialog Is Nothing Then Return
-                             timer.Dispose()
-                             act(dialog)
-                           End Sub
-    timer.Start()
-  End Sub
-
   ''' <summary>Sets up Bluetooth measurements with the given DUT address source through the program (J17), after dropping a link.</summary>
   Private Sub Configure(ByVal source As MT8855.BluetoothDutAddressSource, Optional ByVal address As String = Headphones, Optional ByVal allowDut As Boolean = False)
     Dim c As UserInterfaceBase.BluetoothConfiguration = CType(Member(Panel, "mBluetoothConfiguration"), UserInterfaceBase.BluetoothConfiguration)

@@ -173,6 +173,43 @@ Public Class MeasurementTests
   End Sub
 
   <Fact>
+  Public Sub AFrequencyListEnteredOutOfOrderIsSweptInRisingOrder()
+    Dim window As Form = Start()
+    Dim config As UserInterfaceBase.MeasurementConfiguration = Shown(window)
+    config.frequencyResponseMeasurementEnabled = True
+    config.frequencyResponseMeasurementConfiguration.sweepType = MT8855.FrequencyResponseMeasurementSweepType.List
+    config.frequencyResponseMeasurementConfiguration.frequencyList = Enumerable.Range(1, 3).Select(Function(f) New UserInterfaceBase.FrequencyResponseMeasurementFrequencyPoint With {.frequency = f.ToString(), .frequencyUnits = UserInterfaceBase.MeasurementFrequencyUnits.kHz}).ToArray()
+    Configure(window, config)
+
+    ' In the dialog: Frequency Response, its three list rows typed as 5 kHz, 100 Hz and 1 kHz, then OK.
+    OnDialog(Of MeasurementConfigurationForm)(Sub(d)
+                                                Try
+                                                  Dim graphical As Object = Member(d, "GraphicTable")
+                                                  Dim frequencyResponse As Control = CType(Member(graphical, "TableLayoutPanel"), TableLayoutPanel).GetControlFromPosition(0, 1)
+                                                  graphical.GetType().GetMethod("SelectRowClick", Flags).Invoke(graphical, {frequencyResponse, EventArgs.Empty})
+                                                  Dim rows As List(Of UIControls.Tables.TableRow) = CType(Member(d, "FreqResponseListSettings"), UIControls.Tables.SettingsTable).TableRows
+                                                  rows(0)(1).TextBox.Text = "5"
+                                                  rows(1)(1).TextBox.Text = "100"
+                                                  rows(1)(2).ComboBox.SelectedIndex = UserInterfaceBase.MeasurementFrequencyUnits.Hz
+                                                  rows(2)(1).TextBox.Text = "1"
+                                                  ProgramAccess.Click(d, "OKButton")
+                                                Finally
+                                                  d.Close()
+                                                End Try
+                                              End Sub)
+    Using boxes As New MessageBoxes(DialogResult.OK)
+      ProgramAccess.Click(Member(window, "mMeasurementControlForm"), "ConfigureMeasurementsButton")
+      Assert.Empty(boxes.Shown)
+    End Using
+
+    Dim measured As MT8855.MeasurementConfiguration
+    Unit.GetMeasurementConfiguration(measured)
+    Assert.Equal(New UShort() {100, 1000, 5000}, measured.frequencyResponseMeasurementConfiguration.frequencyList)
+    RunOnce(window)
+    Assert.Equal(New Single() {0.1, 1, 5}, Series(window, "mFrequencyResponseMeasurementResultForm")(0).Points.Select(Function(p) p.X))
+  End Sub
+
+  <Fact>
   Public Sub ValidatingASettingChangesNothingAndRejectsOneOutOfRange()
     Dim window As Form = Start()
     Dim config As UserInterfaceBase.MeasurementConfiguration = Shown(window)

@@ -139,8 +139,15 @@ Namespace MT8855x.BlueAudio
         End Structure
 
         Public Structure FrequencyResponseMeasurementFrequencyPoint
+            Implements IComparable(Of FrequencyResponseMeasurementFrequencyPoint)
             Public frequency As String
             Public frequencyUnits As MeasurementFrequencyUnits
+
+            ' Sorts the points by their frequency in Hz.
+            Public Function CompareTo(ByVal other As FrequencyResponseMeasurementFrequencyPoint) As Integer Implements IComparable(Of FrequencyResponseMeasurementFrequencyPoint).CompareTo
+                Return ConversionFunctions.ConvertMeasurementFrequencyStringToDouble(frequency, frequencyUnits, MeasurementFrequencyUnits.Hz).CompareTo( _
+                       ConversionFunctions.ConvertMeasurementFrequencyStringToDouble(other.frequency, other.frequencyUnits, MeasurementFrequencyUnits.Hz))
+            End Function
         End Structure
 
         Public Structure FrequencyResponseMeasurementConfiguration
