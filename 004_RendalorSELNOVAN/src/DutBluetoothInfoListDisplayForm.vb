@@ -121,7 +121,8 @@ Public Class DutBluetoothInfoListDisplayForm
 
     ''' <summary>
     ''' The form is hidden and reused, not disposed. Close() called from code also reports
-    ''' UserClosing, so every close through the buttons lands here and is cancelled.
+    ''' UserClosing, so every close through the buttons lands here. Once a search has ended the
+    ''' close goes ahead: a closed modal dialog is only hidden, and its owner is enabled again.
     ''' </summary>
     Private Sub DutBluetoothInfoListDisplayForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         If (e.CloseReason = CloseReason.UserClosing) Then
@@ -134,8 +135,9 @@ Public Class DutBluetoothInfoListDisplayForm
                 ActionButton.Text = mCancelInquiryActionButtonText
                 ActionButton.Enabled = True
                 CloseButton.Enabled = False
+            Else
+                e.Cancel = True
             End If
-            e.Cancel = True
         End If
         ' This runs for every close reason. mDutBluetoothInfo holds the caller's list by
         ' reference, so the caller's list is emptied too.

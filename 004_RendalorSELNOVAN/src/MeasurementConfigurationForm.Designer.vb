@@ -380,9 +380,9 @@ Partial Class MeasurementConfigurationForm
         Me.ClientSize = New System.Drawing.Size(873, 524)
         Me.Controls.Add(Me.GraphicalMeasurementsSummaryGroupBox)
         Me.Controls.Add(Me.NumericMeasurementsSummaryGroupBox)
-        Me.Controls.Add(Me.MeasurementConfigurationGroupBox)
         Me.Controls.Add(Me.CancelButton)
         Me.Controls.Add(Me.OKButton)
+        Me.Controls.Add(Me.MeasurementConfigurationGroupBox)
         Me.DoubleBuffered = True
         Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
