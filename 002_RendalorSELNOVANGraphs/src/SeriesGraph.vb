@@ -358,7 +358,11 @@ Public Class SeriesGraph
       Using g As Graphics = Graphics.FromImage(bmp)
         DrawGraph(g, bmp.Size)
       End Using
-      bmp.Save(fileName, ImageFormat.Png)
+      Select Case IO.Path.GetExtension(fileName).ToLowerInvariant()
+        Case ".jpg", ".jpeg" : bmp.Save(fileName, ImageFormat.Jpeg)
+        Case ".bmp" : bmp.Save(fileName, ImageFormat.Bmp)
+        Case Else : bmp.Save(fileName, ImageFormat.Png)
+      End Select
     End Using
   End Sub
 

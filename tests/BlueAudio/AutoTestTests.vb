@@ -326,6 +326,17 @@ Public Class AutoTestTests
     RunToEnd()
   End Sub
 
+  ''' <summary>The report the program wrote, through the stylesheet shipped beside BlueAudio.exe: it shows the level measured and its status.</summary>
+  Private Sub AssertReportShowsLevel(ByVal status As String)
+    Dim xsl As New Xml.Xsl.XslCompiledTransform()
+    xsl.Load(Path.Combine(Path.GetDirectoryName(GetType(AutoTest.MainAutoTest).Assembly.Location), "AutoTestReport.xsl"))
+    Dim html As New StringWriter()
+    xsl.Transform(mReport, Nothing, html)
+    Dim level As String = Xml.Linq.XDocument.Load(mReport).Root.Element("testCaseResults").Element("AutoTestCaseResult").Element("levelMeasurementresult").Element("leftChannelReferenceResult").Value
+    Assert.Contains("<td>" & level & "</td>", html.ToString())
+    Assert.Contains("<td>" & status & "</td>", html.ToString())
+  End Sub
+
   ''' <summary>Opens Tools > Report Database, runs query in it, then closes it.</summary>
   Private Sub InQueryWindow(ByVal query As Action(Of DatabaseQueryForm))
     Invoke(mWindow, "DatabaseStatusTimer_Tick", Nothing, EventArgs.Empty)
@@ -353,8 +364,11 @@ Public Class AutoTestTests
     BlueAudioTests.Raise(mWindow, "OnDatabaseFileLoadRequested", open)
     Assert.False(open.FileRequestFailed)
     Tick(Plan.Nodes(1), True)
+    Tick(Plan.Nodes(2), True)
     RunWithLevelLimit("10")
+    AssertReportShowsLevel("Passed")
     RunWithLevelLimit("-40")
+    AssertReportShowsLevel("Failed")
     Assert.Contains("Test Plan Result:" & New String(ControlChars.Tab, 5) & "Failed", Output())
     Dim found As New List(Of String)
     Using boxes As New MessageBoxes(DialogResult.OK)
