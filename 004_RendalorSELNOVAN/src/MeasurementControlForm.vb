@@ -814,15 +814,13 @@ Public Class MeasurementControlForm
                 Case MeasurementControlForm.TestPlanNodeType.BluetoothGroup
 
                     ' A Bluetooth group node sits directly under its test case, so the parent
-                    ' index is the test case index. SelectedNode is used rather than e.Node.
-                    ' MouseDown has already selected the node under the cursor before the checkbox
-                    ' toggles, so the two normally match.
-                    Dim testCaseConfig As UserInterfaceBase.TestCaseConfiguration = mTestPlanConfiguration.testCases(TestPlanTreeView.SelectedNode.Parent.Index)
+                    ' index is the test case index.
+                    Dim testCaseConfig As UserInterfaceBase.TestCaseConfiguration = mTestPlanConfiguration.testCases(e.Node.Parent.Index)
                     testCaseConfig.bluetoothConfiguration.bluetoothConnectionEnabled = e.Node.Checked
 
                     'Notify that test case bluetooth config has been updated
                     Dim eventArgs As New BluetoothConfigurationUpdatedEventArgs(testCaseConfig.bluetoothConfiguration)
-                    eventArgs.TestCaseIndex = TestPlanTreeView.SelectedNode.Parent.Index
+                    eventArgs.TestCaseIndex = e.Node.Parent.Index
                     OnBluetoothConfigurationUpdated(eventArgs)
                     'Clean Up
                     testCaseConfig = Nothing
@@ -830,12 +828,12 @@ Public Class MeasurementControlForm
 
                 Case MeasurementControlForm.TestPlanNodeType.TestCase
 
-                    Dim testCaseConfig As UserInterfaceBase.TestCaseConfiguration = mTestPlanConfiguration.testCases(TestPlanTreeView.SelectedNode.Index)
+                    Dim testCaseConfig As UserInterfaceBase.TestCaseConfiguration = mTestPlanConfiguration.testCases(e.Node.Index)
                     testCaseConfig.enabled = e.Node.Checked
 
                     'Generate event that will trigger UI update once command is sent to test set
                     Dim eventArgs As New TestPlanEditTestCaseRequestedEventArgs(TestPlanEditTestCaseRequestedEventArgs.EditOperationType.SetToCustomSettings, _
-                                                                                TestPlanTreeView.SelectedNode.Index, _
+                                                                                e.Node.Index, _
                                                                                 Nothing, _
                                                                                 testCaseConfig)
 

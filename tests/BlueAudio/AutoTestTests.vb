@@ -63,9 +63,8 @@ Public Class AutoTestTests
     CType(Member(mControl, item), ToolStripMenuItem).PerformClick()
   End Sub
 
-  ''' <summary>Ticks or unticks node's check box with the mouse.</summary>
+  ''' <summary>Ticks or unticks node's check box with the mouse (under Mono this leaves the selection as it is).</summary>
   Private Sub Tick(ByVal node As TreeNode, ByVal check As Boolean)
-    mTree.SelectedNode = node
     node.Checked = check
     Invoke(mControl, "TestPlanTreeView_AfterCheck", mTree, New TreeViewEventArgs(node, TreeViewAction.ByMouse))
   End Sub
@@ -164,14 +163,15 @@ Public Class AutoTestTests
     Rename(Plan.Nodes(0), "Tone")
     Choose(Plan.Nodes(0), "TestCaseDuplicateToolStripMenuItem")
     Invoke(mControl, "OnLoopCounterUpdated", 0, 5)
-    Tick(Plan.Nodes(0), False)
+    mTree.SelectedNode = Plan.Nodes(0)
+    Tick(Plan.Nodes(1), False)
     BlueAudioTests.Raise(mWindow, "OnFileSaveRequested", New FileAccessRequestedEventArgs(file))
     Assert.Equal("BlueAudioFile", Xml.Linq.XDocument.Load(file).Root.Name.LocalName)
 
     Choose(Plan.Nodes(1), "TestCaseDeleteToolStripMenuItem")
-    Assert.Equal("Tone(off)", CaseNames())
+    Assert.Equal("Tone", CaseNames())
     BlueAudioTests.Raise(mWindow, "OnFileLoadRequested", New FileAccessRequestedEventArgs(file))
-    Assert.Equal("Tone(off),Tone(1)", CaseNames())
+    Assert.Equal("Tone,Tone(1)(off)", CaseNames())
     Assert.Equal("Measurements (x5)", Plan.Nodes(0).Nodes(2).Text)
     IO.File.Delete(file)
   End Sub
@@ -288,7 +288,8 @@ Public Class AutoTestTests
     Assert.True(Date.Now - started < TimeSpan.FromSeconds(8))
     Assert.Contains("Test Plan Stopped", Output())
     Assert.False(TestSetContainer.GetSingleInstance().ActiveTestSet.MeasurementsRunning())
-    Assert.Contains("Short", Xml.Linq.XDocument.Load(mReport).Root.Element("testCaseResults").Elements().Select(Function(r) r.Element("testCaseName").Value))
+    ' The stopped case keeps its two finished rounds.
+    Assert.Equal({"Short", "Long (Loop 1 of 2)", "Long (Loop 2 of 2)"}, Xml.Linq.XDocument.Load(mReport).Root.Element("testCaseResults").Elements().Select(Function(r) r.Element("testCaseName").Value))
     File.Delete(mReport)
   End Sub
 

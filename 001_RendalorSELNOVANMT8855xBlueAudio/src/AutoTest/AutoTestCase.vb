@@ -280,6 +280,8 @@ Namespace AutoTest
                 ITCUnitFailed()
 
             Case TestCaseUnitStatusType.Stopped
+                ' A stopped unit hands on what it finished, as a completed one does.
+                ITCUnitTidyUpAfterComplete(sender)
                 ITCUnitStopped()
 
             Case TestCaseUnitStatusType.Started
