@@ -389,8 +389,11 @@ Public Class MainForm
 
     Private Sub progUpdate(ByVal sender As MT8855, ByVal e As FlashUpdateEventArgs)
         ' Only progress values that are even or a multiple of 5 get through. For example, 3 and 7
-        ' are dropped, while 4, 15 and 25 are shown.
-        If ((CInt(e.Progress) Mod 2) = 0) Or ((CInt(e.Progress) Mod 5) = 0) Then
+        ' are dropped, while 4, 15 and 25 are shown. Progress from a thread-pool thread (THREAD)
+        ' is re-run on the form's UI thread, so UpdateInfo and the controls are only used there.
+        If Me.InvokeRequired Then
+            Me.Invoke(New Action(Of MT8855, FlashUpdateEventArgs)(AddressOf progUpdate), sender, e)
+        ElseIf ((CInt(e.Progress) Mod 2) = 0) Or ((CInt(e.Progress) Mod 5) = 0) Then
             UpdateInfo(e.TestSetSerial) = e
             updateGUI(e.TestSetSerial)
             ' Pumps pending messages after each accepted progress update.

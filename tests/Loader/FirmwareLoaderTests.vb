@@ -1,6 +1,8 @@
+Imports System.Collections.ObjectModel
 Imports System.IO
 Imports System.Reflection
 Imports System.Windows.Forms
+Imports Microsoft.VisualBasic.ApplicationServices
 Imports Rendalor.SELNOVAN.MT8855x.TestSet
 Imports Xunit
 
@@ -18,14 +20,21 @@ Public Class FirmwareLoaderTests
     Return file
   End Function
 
-  <Fact>
-  Public Sub LoadFlashesBothSelectedUnitsToFinishedAndTheNewVersion()
+  ''' <summary>Started with THREAD, the loader flashes the units on thread-pool threads at the same time.</summary>
+  <Theory>
+  <InlineData(False)>
+  <InlineData(True)>
+  Public Sub LoadFlashesEverySelectedUnitToFinishedAndTheNewVersion(ByVal threaded As Boolean)
     Dim units As String = Environment.GetEnvironmentVariable(MT8855.UnitsVariable)
-    Environment.SetEnvironmentVariable(MT8855.UnitsVariable, "2")
-    Dim serials As String() = {"SIM000001", "SIM000002"}
+    Environment.SetEnvironmentVariable(MT8855.UnitsVariable, "3")
+    Dim serials As String() = {"SIM000001", "SIM000002", "SIM000003"}
     Dim unit As New MT8855(serials(0))
     Dim restore As String = Update(unit.SystemVersion, unit.ArmVersion, unit.BTVersion)
     Dim form As New MainForm()
+    ' The loader's command line, as My.Application reads it.
+    Dim app As ConsoleApplicationBase = GetType(MainForm).Assembly.GetType("My.MyProject").GetProperty("Application", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+    Dim commandLine As PropertyInfo = GetType(ConsoleApplicationBase).GetProperty("InternalCommandLine", Flags)
+    commandLine.SetValue(app, New ReadOnlyCollection(Of String)(If(threaded, {"THREAD"}, New String() {})))
     Try
       form.Show()
       ' What Browse does once a file is picked: read its version and select the units that differ.
@@ -41,9 +50,13 @@ Public Class FirmwareLoaderTests
         Dim serial As String = status.Key
         AddHandler status.Value.TextChanged, Sub(s, e) If CType(s, Label).Text = "Finished" Then finished.Add(serial)
       Next
-      CType(form.Controls.Find("LoadButton", True)(0), Button).PerformClick()
+      ' A unit's thread that dies leaves the load waiting for ever; Mono lets this tick's exception out of the wait.
+      Using deadline As New Timer With {.Interval = 60000, .Enabled = True}
+        AddHandler deadline.Tick, Sub() Throw New TimeoutException("The load did not finish.")
+        CType(form.Controls.Find("LoadButton", True)(0), Button).PerformClick()
+      End Using
 
-      Assert.Equal(serials, finished.ToArray())
+      Assert.Equal(serials, finished.OrderBy(Function(s) s).ToArray())
       Assert.False(Field(Of Boolean)(form, "LoadError"))
       ' After the restart wait the loader lists the units again, now with the file's version.
       Assert.True(Field(Of Dictionary(Of String, CheckBox))(form, "mCheckBox").Values.All(Function(b) b.Text.EndsWith(": 3.9.0")))
@@ -52,6 +65,7 @@ Public Class FirmwareLoaderTests
       Next
     Finally
       form.Dispose()
+      commandLine.SetValue(app, Nothing)
       For Each serial As String In serials
         Call New MT8855(serial).BootLoad(restore)
       Next
