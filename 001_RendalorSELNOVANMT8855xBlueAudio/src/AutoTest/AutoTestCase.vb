@@ -211,7 +211,8 @@ Namespace AutoTest
     Private Sub CreateClearDownList()
         ' Create the list
         mTestCaseUnits = New List(Of ITestCaseUnit)
-        mTestCaseUnitIndex = 0
+        ' ITCUnitCompleted raises the index before starting a unit, so begin one below the first
+        mTestCaseUnitIndex = -1
 
         ' Terminate existing links (if appropriate)
         If ((mExecutingMT8855.ConnectionState = MT8855.BluetoothConnectionState.Connected) OrElse (mExecutingMT8855.ConnectionState = MT8855.BluetoothConnectionState.Connecting)) Then
