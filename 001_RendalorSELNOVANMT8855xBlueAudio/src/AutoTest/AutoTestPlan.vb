@@ -325,6 +325,10 @@ Namespace AutoTest
                         'Process the stopped test
                         Stage = AutoTestPlanStage.TestPlanComplete 'Rather than maintain three similar routines, this case is treated like the testplancomplete - just an error to report.
 
+                    Case AutoTestPlanStage.Failed
+                        mErrorState = True
+                        mStage = AutoTestPlanStage.TestPlanComplete
+
                     Case AutoTestPlanStage.WaitingForEvent
                         ' Leaves ProcessStage. The run resumes when the test case calls
                         ' TestCaseEventHandler.
