@@ -114,7 +114,7 @@ Public Class DisconnectDUTTCUnit
         ' The order sets precedence: a failure outranks a disconnect, and a disconnect outranks
         ' Stop. TimedOut is whatever is left when no flag is set. This runs on the synchronization
         ' context captured by RunWorkerAsync.
-        If mFailed Then
+        If mFailed OrElse e.Error IsNot Nothing Then
             RaiseEvent StatusEvent(Me, _
                                     New TestCaseUnitStatusEventArgs( _
                                     TestCaseUnitStatusType.Failed, _
