@@ -300,6 +300,7 @@ Namespace AutoTest
 
                 'Report invalid settings.
                 mBlueAudioStatus.ReportInvalidSettings(invalidList)
+                e.ValidationFailed = True
             Else
                 If e.ThdMeasurementResultUnitsChanged Then
                     ' The upper limit is passed as both source and destination, so the stored
@@ -979,8 +980,9 @@ Namespace AutoTest
             ' the end of the Try block.
             created = False
 
+            Dim writer As System.Xml.XmlTextWriter = Nothing
             Try
-                Dim writer As New System.Xml.XmlTextWriter(filePath, Nothing)
+                writer = New System.Xml.XmlTextWriter(filePath, Nothing)
                 writer.WriteStartDocument()
 
                 ' Passing Nothing for xslFilePath writes the report without a stylesheet
@@ -1006,6 +1008,10 @@ Namespace AutoTest
 
             Catch ex As Exception
                 Throw
+            Finally
+                If writer IsNot Nothing Then
+                    writer.Close()
+                End If
             End Try
 
         End Sub
