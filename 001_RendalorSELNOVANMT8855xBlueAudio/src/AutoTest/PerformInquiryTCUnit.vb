@@ -151,15 +151,15 @@ Public Class PerformInquiryTCUnit
     Private Sub Finished(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
         ' This is three tabs of indentation. The Stopped message uses one tab.
         Dim padding As String = New String(ControlChars.Tab, 3)
-        ' Precedence is failure, then inquiry complete, then Stop, then the instrument's timeout.
-        ' A Cancelled update after CancelInquiry sets mInquiryComplete, so a stopped inquiry can
-        ' be reported as complete here.
+        ' Precedence is failure, then Stop, then inquiry complete, then the instrument's timeout.
+        ' A Cancelled update after CancelInquiry sets mInquiryComplete, so the completed branch
+        ' is skipped when the unit was stopped.
         If mFailed Then
             RaiseEvent StatusEvent(Me, _
                                     New TestCaseUnitStatusEventArgs( _
                                     TestCaseUnitStatusType.Failed, _
                                     0, padding & "@ER[Inquiry Failed]."))
-        ElseIf mInquiryComplete Then ' Inquiry completed
+        ElseIf mInquiryComplete AndAlso Not mStopped Then ' Inquiry completed
             If mDeviceFound Then
                 If DUTDevice.IsValid Then
                     ' An address source other than Address or FriendlyName raises no status event.
@@ -243,8 +243,8 @@ Public Class PerformInquiryTCUnit
     ''' </summary>
     Private Sub TestSetInquiryUpdate(ByVal sender As MT8855, _
                                         ByVal e As BluetoothInquiryUpdateEventArgs)
-        ' Aborted and Cancelled end the wait through mInquiryComplete. Completed and DeviceFound
-        ' only refresh the device. Other statuses are ignored.
+        ' Aborted, Cancelled and Completed end the wait through mInquiryComplete. Completed and
+        ' DeviceFound refresh the device. Other statuses are ignored.
         Select Case e.InquiryStatus
 
             Case MT8855.BluetoothInquiryStatus.Aborted
