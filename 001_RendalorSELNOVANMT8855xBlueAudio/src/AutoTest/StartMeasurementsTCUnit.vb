@@ -415,7 +415,9 @@ Namespace AutoTest
             ' Round n fills list entry n-1. mCurrentLoopCount has just been incremented, so this
             ' moves to the entry for the round about to start. For example, after round 1 ends the
             ' count is 2 and entry 1 becomes current.
-            mTestResult = mTestResultList.Item(mCurrentLoopCount - 1)
+            If mCurrentLoopCount <= mLoopCounter Then
+                mTestResult = mTestResultList.Item(mCurrentLoopCount - 1)
+            End If
         End Sub
 
 #Region "IDisposable Support"
