@@ -175,6 +175,7 @@ Partial Public Class BlueAudio
                     Dim mainForm As Form = CType(Activator.CreateInstance(mainFormType), Form)
                     mUserInterface.RemoveWaitMessage()
                     mainForm.ShowDialog()
+                    mainForm.Dispose()
                     mainForm = Nothing
                     mainFormType = Nothing
                 End If
@@ -186,6 +187,7 @@ Partial Public Class BlueAudio
                 MessageBox.Show(ex.InnerException.Message, ex.InnerException.Source, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         Finally
+            mUserInterface.RemoveWaitMessage()
             firmwareLoaderAssembly = Nothing
         End Try
         mInstrumentControl.USBNotify = True
