@@ -38,7 +38,6 @@ Partial Public Class Convert
             ' UShort.MaxValue, 65535, as the step count and adds nothing to invalidList, so an
             ' unusable step count never appears as a rejected setting.
             mt8855FrequencyResponseMeasurementConfiguration.NumberOfFrequencySteps = UShort.MaxValue
-            returnValue = ConversionStatus.Success
         End Try
 
         ' Set the swept type
@@ -52,7 +51,7 @@ Partial Public Class Convert
 
         ' If a frequency list was given, check it for empty entries and then copy it into mt8855FrequencyResponseMeasurementConfiguration.frequencyList
         ' Otherwise, if the swept type is list, report that the frequency list is empty
-        If uiFrequencyResponseMeasurementConfiguration.frequencyList IsNot Nothing Then
+        If uiFrequencyResponseMeasurementConfiguration.frequencyList IsNot Nothing AndAlso uiFrequencyResponseMeasurementConfiguration.frequencyList.Length > 0 Then
             ' Every entry is checked before anything is copied, so a list with any empty entry
             ' leaves the instrument list exactly as it was. Because of Exit For, only the first
             ' empty entry is reported, however many there are.
@@ -87,8 +86,7 @@ Partial Public Class Convert
                 Next
             End If
         Else
-            ' Only a Nothing list is reported here. A list with no entries that is not Nothing
-            ' takes the branch above and adds no entry.
+            ' A Nothing list and a list with no entries are both reported here.
             If uiFrequencyResponseMeasurementConfiguration.sweepType = MT8855.FrequencyResponseMeasurementSweepType.List Then
                 invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.FrequencyResponseMeasurementConfigurationFrequencyList, MT8855.SettingsStatusCode.InvalidParameterValue, "Swept Type is set to 'List', but Frequency List is empty.", Nothing))
                 returnValue = ConversionStatus.Failed
@@ -103,7 +101,6 @@ Partial Public Class Convert
             ' CByte accepts only 0 to 255. "300", "-1" or an empty string throws, and the count
             ' becomes Byte.MaxValue, 255, again without an entry in invalidList.
             mt8855FrequencyResponseMeasurementConfiguration.averagingNumber = Byte.MaxValue
-            returnValue = ConversionStatus.Success
         End Try
         mt8855FrequencyResponseMeasurementConfiguration.limitCheckingEnabled = uiFrequencyResponseMeasurementConfiguration.limitCheckingEnabled
 
