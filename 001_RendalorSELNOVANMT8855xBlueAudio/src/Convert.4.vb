@@ -163,7 +163,6 @@ Partial Public Class Convert
             ' A steps count CUShort rejects is sent as &HFFFF, the largest UShort, and no
             ' invalidList entry is added for it.
             mt8855ThdPlusNvsFrequencyMeasurementConfiguration.NumberOfFrequencySteps = &HFFFF
-            conversionStatus = ConversionStatus.Success
         End Try
 
         mt8855ThdPlusNvsFrequencyMeasurementConfiguration.resultUnits = uiThdPlusNvsFrequencyMeasurementConfiguration.resultUnits
@@ -175,7 +174,6 @@ Partial Public Class Convert
             ' An averaging count CByte rejects is sent as &HFF, the largest Byte, and no
             ' invalidList entry is added for it.
             mt8855ThdPlusNvsFrequencyMeasurementConfiguration.averagingNumber = &HFF
-            conversionStatus = ConversionStatus.Success
         End Try
 
         ' Copying stimulusIsBluetooth is required for the read-back direction. There it
@@ -256,7 +254,6 @@ Partial Public Class Convert
             ' A steps count CUShort rejects is sent as &HFFFF, the largest UShort, and no
             ' invalidList entry is added for it.
             mt8855ThdPlusNvsLevelMeasurementConfiguration.NumberOfLevelSteps = &HFFFF
-            conversionStatus = ConversionStatus.Success
         End Try
 
         mt8855ThdPlusNvsLevelMeasurementConfiguration.resultUnits = uiThdPlusNvsLevelMeasurementConfiguration.resultUnits
@@ -269,7 +266,6 @@ Partial Public Class Convert
             ' An averaging count CByte rejects is sent as &HFF, the largest Byte, and no
             ' invalidList entry is added for it.
             mt8855ThdPlusNvsLevelMeasurementConfiguration.averagingNumber = &HFF
-            conversionStatus = ConversionStatus.Success
         End Try
         ' Copying stimulusIsBluetooth is required for the read-back direction. There it
         ' decides whether the stored levels are shown in dBm or dBV.
