@@ -24,9 +24,9 @@ Partial Public Class Convert
         Dim mt8855Measurement As MeasurementConfiguration
         Dim mt8855TestSetConfig As TestSetConfiguration
 
-        uiTestPlanConfiguration.name = autoTestPlan.Name
-
         If IsNothing(autoTestPlan) = False Then
+            uiTestPlanConfiguration.name = autoTestPlan.Name
+
             ' The test case list is replaced, so cases already held in uiTestPlanConfiguration
             ' are dropped, not merged.
             uiTestPlanConfiguration.testCases = New System.Collections.Generic.List(Of UserInterfaceBase.TestCaseConfiguration)
