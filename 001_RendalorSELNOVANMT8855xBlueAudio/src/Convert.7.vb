@@ -527,9 +527,9 @@ Partial Public Class Convert
         ' the copy below.
         uiTHDPlusNvsFrequencyMeasurementResult.NumberOfPoints = mt8855THDPlusNvsFrequencyMeasurementResult.NumberOfPoints
         uiTHDPlusNvsFrequencyMeasurementResult.totalNumberOfSteps = mt8855THDPlusNvsFrequencyMeasurementResult.TotalNumberOfSteps
-        ReDim uiTHDPlusNvsFrequencyMeasurementResult.leftChannelResults(mt8855THDPlusNvsFrequencyMeasurementResult.NumberOfPoints)
-        ReDim uiTHDPlusNvsFrequencyMeasurementResult.rightChannelResults(mt8855THDPlusNvsFrequencyMeasurementResult.NumberOfPoints)
-        ReDim uiTHDPlusNvsFrequencyMeasurementResult.frequencyValues(mt8855THDPlusNvsFrequencyMeasurementResult.NumberOfPoints)
+        ReDim uiTHDPlusNvsFrequencyMeasurementResult.leftChannelResults(mt8855THDPlusNvsFrequencyMeasurementResult.NumberOfPoints - 1)
+        ReDim uiTHDPlusNvsFrequencyMeasurementResult.rightChannelResults(mt8855THDPlusNvsFrequencyMeasurementResult.NumberOfPoints - 1)
+        ReDim uiTHDPlusNvsFrequencyMeasurementResult.frequencyValues(mt8855THDPlusNvsFrequencyMeasurementResult.NumberOfPoints - 1)
         ' The loop copies NumberOfPoints entries from each source array, so those arrays must hold
         ' at least that many. With zero points nothing is copied.
         For i As Int32 = 0 To (mt8855THDPlusNvsFrequencyMeasurementResult.NumberOfPoints - 1)
@@ -562,9 +562,9 @@ Partial Public Class Convert
         ' the copy below.
         uiTHDPlusNvsLevelMeasurementResult.NumberOfPoints = mt8855THDPlusNvsLevelMeasurementResult.NumberOfPoints
         uiTHDPlusNvsLevelMeasurementResult.totalNumberOfSteps = mt8855THDPlusNvsLevelMeasurementResult.TotalNumberOfSteps
-        ReDim uiTHDPlusNvsLevelMeasurementResult.leftChannelResults(mt8855THDPlusNvsLevelMeasurementResult.NumberOfPoints)
-        ReDim uiTHDPlusNvsLevelMeasurementResult.rightChannelResults(mt8855THDPlusNvsLevelMeasurementResult.NumberOfPoints)
-        ReDim uiTHDPlusNvsLevelMeasurementResult.levelValues(mt8855THDPlusNvsLevelMeasurementResult.NumberOfPoints)
+        ReDim uiTHDPlusNvsLevelMeasurementResult.leftChannelResults(mt8855THDPlusNvsLevelMeasurementResult.NumberOfPoints - 1)
+        ReDim uiTHDPlusNvsLevelMeasurementResult.rightChannelResults(mt8855THDPlusNvsLevelMeasurementResult.NumberOfPoints - 1)
+        ReDim uiTHDPlusNvsLevelMeasurementResult.levelValues(mt8855THDPlusNvsLevelMeasurementResult.NumberOfPoints - 1)
         ' The loop copies NumberOfPoints entries from each source array, so those arrays must hold
         ' at least that many. With zero points nothing is copied.
         For i As Int32 = 0 To (mt8855THDPlusNvsLevelMeasurementResult.NumberOfPoints - 1)
