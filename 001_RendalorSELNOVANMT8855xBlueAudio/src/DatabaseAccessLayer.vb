@@ -73,9 +73,12 @@ Public Class DatabaseAccessLayer
             Return mFilename
         End Get
         Set(ByVal Value As String)
-            If mDB IsNot Nothing Then
-                mDB.Close()
-            End If
+            SyncLock lock
+                If mDB IsNot Nothing Then
+                    mDB.Close()
+                    mDB = Nothing
+                End If
+            End SyncLock
             Try
                 mDB = Db4oFactory.OpenFile(Value)
                 mFilename = Value
@@ -121,12 +124,14 @@ Public Class DatabaseAccessLayer
         If mDisposedValue = False Then
             If disposing = True Then
                 ' Free the singlular database handle & destroy the instance.
-                If mDB IsNot Nothing Then
-                    ' Pending stores are committed before the container is closed.
-                    mDB.Commit()
-                    mDB.Close()
-                    mDB = Nothing
-                End If
+                SyncLock lock
+                    If mDB IsNot Nothing Then
+                        ' Pending stores are committed before the container is closed.
+                        mDB.Commit()
+                        mDB.Close()
+                        mDB = Nothing
+                    End If
+                End SyncLock
             End If
         End If
         mDisposedValue = True
@@ -144,6 +149,7 @@ Public Class DatabaseAccessLayer
         Try
             ' Stores run on worker threads, and this lock serializes them on the single container.
             SyncLock lock
+                If mDB Is Nothing Then Return
                 mDB.Store(report)
             End SyncLock
         Catch ex As Ext.Db4oException
@@ -186,6 +192,7 @@ Public Class DatabaseAccessLayer
         ' change.
         For i = 0 To mRecords.Count - 1
             AutoTestPlanReportObject = CType(mRecords.Item(i), AutoTestPlanReport)
+            mDB.Activate(AutoTestPlanReportObject, Int32.MaxValue)
             ReportSummary = New ReportHeader
             ReportSummary.LimitCheckStatus = AutoTestPlanReportObject.limitCheckStatus
             ReportSummary.StartDate = AutoTestPlanReportObject.StartTime
