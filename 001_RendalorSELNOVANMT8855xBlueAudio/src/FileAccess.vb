@@ -197,6 +197,11 @@ Public Class BlueAudioFileAccess
         ' takes that form.
         Convert.UiToMt8855CalibrationData(e.CalibrationData, calibrationData)
         statusCode = Me.mTestSetContainer.ActiveTestSet.WriteCalibrationFile(e.CalibrationFilePath, calibrationData)
+        If statusCode <> 0 Then
+            Me.mUserInterface.DisplayMessage("Save Calibration Data", _
+                                             String.Format("Unable to save the {0} calibration file.", System.IO.Path.GetFileName(e.CalibrationFilePath)), _
+                                             MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        End If
 
     End Sub
 
@@ -392,7 +397,7 @@ Public Class BlueAudioFileAccess
         If e.FileRequestFailed = True Then
             Me.mUserInterface.RemoveWaitMessage()
             Me.mUserInterface.DisplayMessage("Load Golden Trace", _
-                                             String.Format("Unable to load the {0} golden trace file.", System.IO.Path.GetFileName(e.FilePath)), _
+                                             String.Format("Unable to load the {0} golden trace file.", System.IO.Path.GetFileName(dlg.FileName)), _
                                              MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Exit Sub
         End If
@@ -447,6 +452,7 @@ Public Class BlueAudioFileAccess
                 If result = 0 Then
                     Me.mBlueAudioStatus.RefreshUIActiveConfiguration(False)
                 Else
+                    Me.mUserInterface.RemoveWaitMessage()
                     Me.mBlueAudioStatus.ReportInvalidSettings(invalidSettings)
                     e.FileRequestFailed = True
                     Exit Sub
