@@ -81,9 +81,9 @@ Public Class InstrumentControl
                                           Windows.Forms.MessageBoxIcon.Exclamation)
         End If
         TestSetCompatibilityCheck(mTestSetContainer.ActiveTestSet)
-        ' The UI is given the requested model and serial from e, not the ones read back from the
-        ' container.
-        mUserInterface.UpdateActiveTestSet(New Rendalor.SELNOVAN.MT8855x.TestSet.MT8855.ModelSerial(e.Model, e.Serial))
+        ' The UI is given the model and serial read back from the container, which may differ from
+        ' the requested ones.
+        mUserInterface.UpdateActiveTestSet(New Rendalor.SELNOVAN.MT8855x.TestSet.MT8855.ModelSerial(mTestSetContainer.ActiveTestSet.Model, mTestSetContainer.ActiveTestSet.Serial))
         mBlueAudioStatus.RefreshUIActiveConfiguration(True)
         mBlueAudioStatus.UpdateBlueAudioStatus()
 
@@ -114,7 +114,7 @@ Public Class InstrumentControl
                 ' This compares object references, not serials, so it fires when the container put
                 ' a different instance in place of the dummy set.
                 If mTestSetContainer.IsDummy = True AndAlso _
-                    mTestSetContainer.Count > 1 AndAlso _
+                    mTestSetContainer.Count > 0 AndAlso _
                     currentActiveTestSet IsNot mTestSetContainer.ActiveTestSet Then
 
                     'This is the transition condition from dummy to a real TestSet
