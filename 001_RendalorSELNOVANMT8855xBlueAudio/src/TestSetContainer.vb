@@ -408,10 +408,6 @@ Public NotInheritable Class TestSetContainer
         For Each ts As  Rendalor.SELNOVAN.MT8855x.TestSet.MT8855 In Me.mTestSets
             If Not testsets.Contains(ts.ModelSerialName) Then
 
-                If Not ts Is Nothing Then
-                    ts.Close()
-                End If
-
                 removed.Add(ts)
 
             End If
@@ -508,6 +504,7 @@ Public NotInheritable Class TestSetContainer
         AddHandler ts.TestSetCommunicationFailure, AddressOf Me.TestSetCommsFailureEventHandlingMethod
         AddHandler ts.ApplicableMeasurementsChanged, AddressOf Me.ApplicableMeasurementsChangedEventHandlingMethod
         AddHandler ts.TestSetStatusReport, AddressOf Me.TestSetStatusReportEventHandlingMethod
+        AddHandler ts.ProgFlashProgress, AddressOf Me.ProgFlashProgressEventHandlingMethod
 
         Return ts
     End Function
