@@ -191,11 +191,11 @@ Public Class Axis
     If xAxisStart <= 0 Then Return endValue
     ' exp is 10 raised to the number of leading decimal places: 0.0123 has floor(Log10) = -2, so
     ' exp = 100 and the test checks whether 1.23 is whole. A whole product means a single
-    ' significant digit, rounded at 2 dp.
+    ' significant digit, rounded at its own decimal place.
     If xAxisStart < 0.1 Then
       exp = 10 ^ (System.Math.Abs(CInt(System.Math.Floor(System.Math.Log10(xAxisStart)))))
       If (xAxisStart * exp) = System.Math.Truncate(xAxisStart * exp) Then
-        dpCounter = 2
+        dpCounter = System.Math.Min(CInt(System.Math.Log10(exp)), 15)
         myNextRepValueAbove = xAxisStart
       Else
         ' Subtracting 1/2000 before rounding to 3 dp pulls the result down: 0.0123 becomes 0.0118
@@ -259,8 +259,8 @@ Public Class Axis
         myNextRepValueAbove = xAxisStart - diff
       End If
     Else
-      ' exp is the power of ten at or below the value, e.g. 100 for 123.789. Truncating to that
-      ' many decimals gives 123.78, which rounding to 1 dp turns into 123.8. Whole numbers keep 0
+      ' exp is the power of ten at or below the value, e.g. 100 for 123.789. Truncating to 1 dp
+      ' gives 123.7, which rounding to 1 dp leaves as 123.7. Whole numbers keep 0
       ' dp and come back unchanged.
       exp = 10 ^ (Math.Abs(CInt(System.Math.Floor(System.Math.Log10(xAxisStart)))))
       If xAxisStart > Math.Truncate(xAxisStart) Then
@@ -268,7 +268,7 @@ Public Class Axis
       Else
         dpCounter = 0
       End If
-      myNextRepValueAbove = Math.Truncate(xAxisStart * exp) / exp
+      myNextRepValueAbove = Math.Truncate(xAxisStart * 10) / 10
     End If
 
 
@@ -422,7 +422,7 @@ Public Module GraphFunctions
   ''' <summary>
   ''' Returns a step of about range / targetSteps, snapped to a tidy multiple of a power of ten.
   ''' Both arguments must be positive for Log10 to give a finite exponent. For example, range 100 in
-  ''' 7 steps gives 14.29, exponent 1, mantissa 1.43 plus 0.5 rounding to 2, so the step is 20.
+  ''' 7 steps gives 14.29, exponent 1, mantissa 1.43 rounding up to 2, so the step is 20.
   ''' </summary>
   Public Function CalcStepSize(ByVal range As Double, ByVal targetSteps As Integer) As Double
     'First we calculate the "unnormalized" step, this is just so our steps don't end up like
@@ -436,9 +436,9 @@ Public Module GraphFunctions
     'with the same "numerical" value as the "unnormalized" step, but without the exponent
     'part (a "basic" value from 0 to 10)
     Dim tempStepPow As Double = 10 ^ tempStepExponent
-    Dim normalizedStep As Integer = CInt(tempStep / tempStepPow + 0.5) 'CInt uses rounding, so we add 0.5 to simulate what Math.Ceiling() does
+    Dim normalizedStep As Integer = CInt(Math.Ceiling(tempStep / tempStepPow)) 'Math.Ceiling rounds the mantissa up to a whole number
     ' Mantissas above 5 become 10, 3 to 5 become 5, and 2 stays 2; 1 or less passes through. Range
-    ' 100 in 3 steps gives mantissa 3.83, rounded to 4, so the step is 50.
+    ' 100 in 3 steps gives mantissa 3.33, rounded up to 4, so the step is 50.
     If normalizedStep > 5 Then
       normalizedStep = 10
     ElseIf normalizedStep > 2 Then
