@@ -31,6 +31,7 @@ Public Class MainForm
     Private LoadError As Boolean 'Flag used to determine if load was successful
 
     Private Delegate Sub dUpdateGUI(ByVal serial As String)
+    Private Delegate Function dReadText(ByVal ctl As Control) As String
 
 #End Region
 
@@ -193,7 +194,9 @@ Public Class MainForm
         For Each item As String In mTestSets.Keys
             ' Set False before the flash starts, so the wait loop cannot finish before this unit
             ' reports.
-            tasks(item) = False
+            SyncLock tasks
+                tasks(item) = False
+            End SyncLock
             If mCheckBox(item).Checked Then
                 ' With "THREAD" on the command line, each unit is flashed on a thread-pool thread
                 ' at the same time as the others. Otherwise each unit is flashed in turn on this
@@ -219,7 +222,9 @@ Public Class MainForm
                 End If
             Else
                 ' Unselected units count as done at once.
-                tasks(item) = True
+                SyncLock tasks
+                    tasks(item) = True
+                End SyncLock
             End If
         Next
 
@@ -233,11 +238,13 @@ Public Class MainForm
         ' finished, so this loop ends on its first pass.
         Do
             isDone = True
-            For Each item As KeyValuePair(Of String, Boolean) In tasks
-                If item.Value = False Then
-                    isDone = False
-                End If
-            Next
+            SyncLock tasks
+                For Each item As KeyValuePair(Of String, Boolean) In tasks
+                    If item.Value = False Then
+                        isDone = False
+                    End If
+                Next
+            End SyncLock
             Threading.Thread.Sleep(1)
             Application.DoEvents()
         Loop Until isDone = True
@@ -268,20 +275,29 @@ Public Class MainForm
         Loop Until timer.ElapsedMilliseconds > milliseconds
     End Sub
 
+    Private Function ReadText(ByVal ctl As Control) As String
+        If ctl.InvokeRequired Then
+            Return CStr(ctl.Invoke(New dReadText(AddressOf ReadText), New Object() {ctl}))
+        End If
+        Return ctl.Text
+    End Function
+
 
     Private Sub AsyncBootloadAll(ByVal serialObj As Object)
         Dim serial As String = CType(serialObj, String)
 
-        Dim statusCode As MT8855.StatusCode = mTestSets.Item(serial).BootLoad(FilePathTextBox.Text)
+        Dim statusCode As MT8855.StatusCode = mTestSets.Item(serial).BootLoad(ReadText(FilePathTextBox))
         ' Success is judged by the status label, not by the returned code. The label only reads
         ' END_TEXT after an AllFilesCopied progress update, so any other final text shows an error
         ' and sets LoadError.
-        If mStatus.Item(serial).Text <> END_TEXT Then
+        If ReadText(mStatus.Item(serial)) <> END_TEXT Then
             displayError(statusCode, serial, "")
             LoadError = True
         End If
 
-        tasks(serial) = True
+        SyncLock tasks
+            tasks(serial) = True
+        End SyncLock
     End Sub
     Private Sub displayError(ByVal StatusCode As Rendalor.SELNOVAN.MT8855x.TestSet.MT8855.StatusCode, ByVal serial As String, ByVal name As String)
         Select Case StatusCode
@@ -299,31 +315,34 @@ Public Class MainForm
     Private Sub AsyncArmFlash(ByVal idx As Object)
         Dim serial As String = CType(idx, String)
 
-        Dim statusCode As MT8855.StatusCode = mTestSets.Item(serial).BootLoadArm(FilePathTextBox.Text)
-        If mStatus.Item(serial).Text <> END_TEXT Then
+        Dim statusCode As MT8855.StatusCode = mTestSets.Item(serial).BootLoadArm(ReadText(FilePathTextBox))
+        If ReadText(mStatus.Item(serial)) <> END_TEXT Then
             displayError(statusCode, serial, "Arm")
             LoadError = True
         End If
 
-        tasks(serial) = True
+        SyncLock tasks
+            tasks(serial) = True
+        End SyncLock
     End Sub
     Private Sub AsyncBC05Flash(ByVal idx As Object)
         Dim serial As String = CType(idx, String)
 
-        Dim statusCode As MT8855.StatusCode = mTestSets.Item(serial).BootLoadBC05(FilePathTextBox.Text)
-        If mStatus.Item(serial).Text <> END_TEXT Then
+        Dim statusCode As MT8855.StatusCode = mTestSets.Item(serial).BootLoadBC05(ReadText(FilePathTextBox))
+        If ReadText(mStatus.Item(serial)) <> END_TEXT Then
             displayError(statusCode, serial, "BT Radio")
             LoadError = True
         End If
 
-        tasks(serial) = True
+        SyncLock tasks
+            tasks(serial) = True
+        End SyncLock
     End Sub
 
     Private Sub updateGUI(ByVal serial As String)
-        ' Static, so there is one value for the whole form and it is shared by every unit. It is
-        ' kept between calls until an ArmComplete, BC05complete or AllFilesCopied update clears
-        ' it.
-        Static info As String = ""
+        ' Static, so there is one value per unit, kept between calls until an ArmComplete,
+        ' BC05complete or AllFilesCopied update for that unit clears it.
+        Static infoBySerial As New Dictionary(Of String, String)
         ' Progress can arrive from a thread-pool thread. The call is re-run on the progress bar's
         ' UI thread before any control is touched.
         If mProgressBar(serial).InvokeRequired Then
@@ -331,9 +350,15 @@ Public Class MainForm
             mProgressBar.Item(serial).Invoke(d, New Object() {serial})
         Else
             Dim text As String = ""
+            Dim info As String = ""
+            If infoBySerial.ContainsKey(serial) Then info = infoBySerial(serial)
+            Dim upd As FlashUpdateEventArgs
+            SyncLock UpdateInfo
+                upd = UpdateInfo.Item(serial)
+            End SyncLock
 
             'Status
-            Select Case UpdateInfo.Item(serial).Type
+            Select Case upd.Type
                 Case FlashUpdateType.EraseArm
                     text = "Erase Arm"
 
@@ -355,7 +380,7 @@ Public Class MainForm
 
 
                 Case FlashUpdateType.FileComplete
-                    info = String.Format("File {0} / {1}", UpdateInfo.Item(serial).CurrentFile, UpdateInfo.Item(serial).NumFiles)
+                    info = String.Format("File {0} / {1}", upd.CurrentFile, upd.NumFiles)
 
                 Case FlashUpdateType.AllFilesCopied
                     info = ""
@@ -364,6 +389,7 @@ Public Class MainForm
                 Case Else
                     text = "Ready"
             End Select
+            infoBySerial(serial) = info
 
             ' An empty text, as after FileComplete, leaves the current status label as it is.
             If (text = "") Or (mStatus.Item(serial).Text = text) Then
@@ -373,7 +399,7 @@ Public Class MainForm
             End If
 
             'Progress Bar
-            mProgressBar.Item(serial).Value = CInt(UpdateInfo.Item(serial).Progress)
+            mProgressBar.Item(serial).Value = CInt(upd.Progress)
             If info <> "" Then
                 ' The file count is drawn straight onto the bar, centred on its client area. It is
                 ' not part of the bar's own painting, so a repaint of the bar wipes it until the
@@ -381,7 +407,9 @@ Public Class MainForm
                 Dim g As Graphics = mProgressBar.Item(serial).CreateGraphics()
                 Dim f As Font = mStatus.Item(serial).Font
                 Dim sf As Size = TextRenderer.MeasureText(info, f)
-                g.DrawString(info, f, New SolidBrush(Color.DarkBlue), (mProgressBar(serial).ClientSize.Width - sf.Width) / 2, (mProgressBar(serial).ClientSize.Height - sf.Height) / 2)
+                Dim brush As New SolidBrush(Color.DarkBlue)
+                g.DrawString(info, f, brush, (mProgressBar(serial).ClientSize.Width - sf.Width) / 2, (mProgressBar(serial).ClientSize.Height - sf.Height) / 2)
+                brush.Dispose()
                 g.Dispose()
             End If
         End If
@@ -394,7 +422,9 @@ Public Class MainForm
         If Me.InvokeRequired Then
             Me.Invoke(New Action(Of MT8855, FlashUpdateEventArgs)(AddressOf progUpdate), sender, e)
         ElseIf ((CInt(e.Progress) Mod 2) = 0) Or ((CInt(e.Progress) Mod 5) = 0) Then
-            UpdateInfo(e.TestSetSerial) = e
+            SyncLock UpdateInfo
+                UpdateInfo(e.TestSetSerial) = e
+            End SyncLock
             updateGUI(e.TestSetSerial)
             ' Pumps pending messages after each accepted progress update.
             Application.DoEvents()
