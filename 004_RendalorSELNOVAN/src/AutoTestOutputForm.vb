@@ -130,9 +130,9 @@ Public Class AutoTestOutputForm
         End If
 
         ' Remove the current paddle character from the end of the current line.
-        OutputTextBox.Text = OutputTextBox.Text.Remove(OutputTextBox.Text.Length - 1, 1)
+        OutputTextBox.Select(OutputTextBox.TextLength - 1, 1)
         ' Write a new paddle state.
-        OutputTextBox.Text += mPaddleStates(Me.mPaddleIndex)
+        OutputTextBox.SelectedText = mPaddleStates(Me.mPaddleIndex)
     End Sub
 
     ' Start the paddle.
