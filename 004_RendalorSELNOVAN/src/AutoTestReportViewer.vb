@@ -20,7 +20,7 @@ Public Class AutoTestReportViewer
 
     Private Sub SetupPrinterButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles SetupPrinterButton.Click
         Try
-            WebBrowser.ShowPrintDialog()
+            WebBrowser.ShowPageSetupDialog()
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Setup Printer", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
