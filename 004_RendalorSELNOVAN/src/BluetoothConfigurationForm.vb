@@ -200,6 +200,7 @@ Public Class BluetoothConfigurationForm
         End Select
 
         ' Device Address
+        Me.BluetoothAddressComboBox.Items.Clear()
         Me.BluetoothAddressComboBox.Text = bluetoothConfiguration.dutAddress
 
         ' Load Bluetooth Device Name and Address into connection history
