@@ -44,6 +44,7 @@ Public Class BluetoothProfileConfigurationForm
         End If
         ' Cleared after the modal dialog closes, so UpdateBluetoothProfileConfiguration forwards
         ' only while the advanced dialog is showing.
+        mAdvancedScoConfigurationForm.Dispose()
         mAdvancedScoConfigurationForm = Nothing
     End Sub
 
@@ -89,8 +90,7 @@ Public Class BluetoothProfileConfigurationForm
                 SBCCodecGroupBox.Enabled = False
             Else
                 'DUT behaves as Source
-                If mBluetoothConnectionState = BluetoothConnectionState.OFF _
-                    OrElse mBluetoothConnectionState = BluetoothConnectionState.TX_AUDIO Then
+                If mBluetoothConnectionState = BluetoothConnectionState.TX_AUDIO Then
                     'Don't allow the user to change the sampling frequency
                     'because this will require a link break and reconnect
                     SBCCodecGroupBox.Enabled = False
