@@ -450,7 +450,9 @@ Public Class CalibrationForm
         ' been saved.
         If File.Exists(Me.CalibrationFilePath) Then
             If MessageBox.Show("Any changes made will be lost. Are you sure you wish to continue?", "Undo Changes", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
-                Me.UpdateCalibrationDataFromFile(Me.mCalibrationFilePath)
+                If Me.UpdateCalibrationDataFromFile(Me.mCalibrationFilePath) Then
+                    Me.mCalDataModified = False
+                End If
             End If
         End If
 
