@@ -257,7 +257,7 @@ Public Class DatabaseQueryForm
         valid = valid And Date.TryParse(FromDateTextBox.Text, Globalization.CultureInfo.GetCultureInfo("en-GB"), Globalization.DateTimeStyles.None, Nothing)
 
         ' Check the format of the date..
-        m = Regex.Match(FromDateTextBox.Text, "^([0-9]|[12][0-9]|3[01])[/.]([0-9]|1[012])[/.](19|20)\d\d$")
+        m = Regex.Match(FromDateTextBox.Text, "^(0?[1-9]|[12][0-9]|3[01])[/.](0?[1-9]|1[012])[/.](19|20)\d\d$")
         valid = valid And m.Success
 
         If Not valid Then
@@ -277,7 +277,7 @@ Public Class DatabaseQueryForm
         valid = valid And Date.TryParse(ToDateTextBox.Text, Globalization.CultureInfo.GetCultureInfo("en-GB"), Globalization.DateTimeStyles.None, Nothing)
 
         ' Check the format of the date..
-        m = Regex.Match(ToDateTextBox.Text, "^([0-9]|[12][0-9]|3[01])[/.]([0-9]|1[012])[/.](19|20)\d\d$")
+        m = Regex.Match(ToDateTextBox.Text, "^(0?[1-9]|[12][0-9]|3[01])[/.](0?[1-9]|1[012])[/.](19|20)\d\d$")
         valid = valid And m.Success
 
         If Not valid Then
