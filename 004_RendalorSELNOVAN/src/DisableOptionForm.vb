@@ -95,7 +95,7 @@ Public Class DisableOptionForm
 
             'Create an array of strings to store the enabled options
             Dim lineNum As Integer = 0
-            Dim enabledOptionLines(mEnabledOptions.Count) As String
+            Dim enabledOptionLines(mEnabledOptions.Count - 1) As String
 
             'Loop through the options and add a line for each to the array
             For Each enabledOption As UShort In mEnabledOptions
@@ -153,8 +153,11 @@ Public Class DisableOptionForm
             Case MT8855.StatusCode.InvalidOptionNumberRequested
                 msg = String.Format("{0} is not a valid option number", mOptionNumber)
 
-            ' Both statuses produce the same "already disabled" message.
-            Case MT8855.StatusCode.OptionCannotBeDisabledFirmwareOptionTooOld, MT8855.StatusCode.OptionAlreadyDisabledByUser
+            ' Each status produces its own message.
+            Case MT8855.StatusCode.OptionCannotBeDisabledFirmwareOptionTooOld
+                msg = String.Format("Option {0} cannot be disabled because the firmware option in test set {1} is too old", mOptionNumber, mTestSetSerialNum)
+
+            Case MT8855.StatusCode.OptionAlreadyDisabledByUser
                 msg = String.Format("Option {0} is already disabled in test set {1}", mOptionNumber, mTestSetSerialNum)
 
             Case MT8855.StatusCode.ActionFailed
