@@ -65,8 +65,16 @@ Public Class DutBluetoothInfoListDisplayForm
         Dim bluetoothConnectionEventArgs As BluetoothConnectionRequestedEventArgs
         ' No selection (-1) or any other failure returns False, so the caller keeps the form open.
         Try
+            Dim selectedText As String = CStr(DutBluetoothInfoListBox.SelectedItem)
+            Dim selectedIndex As Integer = -1
+            For i As Integer = 0 To mDutBluetoothInfo.Count - 1
+                If mDutBluetoothInfo(i).address + vbTab + mDutBluetoothInfo(i).friendlyName = selectedText Then
+                    selectedIndex = i
+                    Exit For
+                End If
+            Next
             bluetoothConnectionEventArgs = New BluetoothConnectionRequestedEventArgs( _
-                mDutBluetoothInfo(DutBluetoothInfoListBox.SelectedIndex))
+                mDutBluetoothInfo(selectedIndex))
         Catch
             Return False
         End Try
@@ -139,10 +147,12 @@ Public Class DutBluetoothInfoListDisplayForm
                 e.Cancel = True
             End If
         End If
-        ' This runs for every close reason. mDutBluetoothInfo holds the caller's list by
+        ' This runs whenever the form is hidden or really closes. mDutBluetoothInfo holds the caller's list by
         ' reference, so the caller's list is emptied too.
-        mDutBluetoothInfo.Clear()
-        DutBluetoothInfoListBox.Items.Clear()
+        If Not e.Cancel OrElse Not Me.Visible Then
+            mDutBluetoothInfo.Clear()
+            DutBluetoothInfoListBox.Items.Clear()
+        End If
     End Sub
 
     ''' <summary>
@@ -172,7 +182,7 @@ Public Class DutBluetoothInfoListDisplayForm
             Case MT8855.BluetoothInquiryStatus.InquiryAborted, _
                  MT8855.BluetoothInquiryStatus.InquirySuccessWithNoResults
                 ActionButton.Enabled = False
-                CloseButton.Enabled = False
+                CloseButton.Enabled = True
                 mActionButtonMode = ActionButtonMode.Connect
                 ActionButton.Text = mConnectActionButtonText
             Case MT8855.BluetoothInquiryStatus.InquiryFailure, _
@@ -195,8 +205,8 @@ Public Class DutBluetoothInfoListDisplayForm
     End Sub
 
     Public Sub UpdateList(ByVal dutBluetoothInfo As List(Of DutBluetoothInfo), ByVal inquiryStatus As MT8855.BluetoothInquiryStatus)
-        UpdateButtons(inquiryStatus)
         mDutBluetoothInfo = dutBluetoothInfo
+        UpdateButtons(inquiryStatus)
         DisplayDutBluetoothInfo(mDutBluetoothInfo)
     End Sub
 End Class ' DutBluetoothInfoListDisplayForm
