@@ -549,6 +549,7 @@ Public Class GraphicalMeasurementResultForm
         mMarkersEnabled = lGraphicalMeasurementResultMarkerConfigurationForm.MarkersEnabled
         mMarkerAPosition = lGraphicalMeasurementResultMarkerConfigurationForm.MarkerAPosition
         mMarkerBPosition = lGraphicalMeasurementResultMarkerConfigurationForm.MarkerBPosition
+        lGraphicalMeasurementResultMarkerConfigurationForm.Dispose()
         ' Out-of-range entries are clamped to the nearest axis end, unlike in ConfigureMarkers,
         ' which resets them to thirds.
         If mMarkerAPosition < mGraph.X_Axis.Start Then mMarkerAPosition = mGraph.X_Axis.Start
@@ -989,6 +990,7 @@ Public Class GraphicalMeasurementResultForm
         mYAxisReferenceLinePosition = lGraphicalMeasurementResultYAxisScaleConfigurationForm.ReferenceLinePosition
         mYAxisReferenceLineValue = lGraphicalMeasurementResultYAxisScaleConfigurationForm.ReferenceLineValue
         mYAxisScalePerDivision = lGraphicalMeasurementResultYAxisScaleConfigurationForm.ScalePerDivision
+        lGraphicalMeasurementResultYAxisScaleConfigurationForm.Dispose()
         ConfigureYAxis(True)
         mGraph.Refresh()
     End Sub
