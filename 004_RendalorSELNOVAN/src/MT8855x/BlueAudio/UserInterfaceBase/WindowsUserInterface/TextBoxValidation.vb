@@ -25,9 +25,11 @@ Namespace MT8855x.BlueAudio.WindowsUserInterface
         Public Shared Function VoltageKeyPressValidator( _
                 ByVal voltageTextBox As TextBox, _
                 Optional ByVal errProvider As ErrorProvider = Nothing) As Boolean
-            ' Empty text passes and returns before the error provider is touched, so any error
-            ' already shown stays.
+            ' Empty text passes and clears any error already shown.
             If voltageTextBox.Text.Length = 0 Then
+                If errProvider IsNot Nothing Then
+                    errProvider.SetError(voltageTextBox, String.Empty)
+                End If
                 Return True
             End If
 
