@@ -446,12 +446,12 @@ Namespace MT8855x.TestSet.BlueAudio
 
                     End If
 
-                    ' This runs on every update with results, rescaled or not. UpdateBarGraph
-                    ' draws on a fresh bitmap and relies on this call for the Y axis and
-                    ' mYaxisRefLine. With an empty list neither is drawn.
-                    DrawYAxis(g)
-
                 End If
+
+                ' This runs on every update, with or without results, rescaled or not.
+                ' UpdateBarGraph draws on a fresh bitmap and relies on this call for the Y axis
+                ' and mYaxisRefLine.
+                DrawYAxis(g)
 
             End Sub
 
@@ -557,12 +557,14 @@ Namespace MT8855x.TestSet.BlueAudio
 
                 Try
 
+                    Dim oldBmap As Bitmap = Me.mbmap
                     Me.mbmap = New Bitmap(Me.mGraphBox.width, Me.mGraphBox.height)
-                    Dim g As System.Drawing.Graphics
-                    g = System.Drawing.Graphics.FromImage(Me.mbmap)
+                    If oldBmap IsNot Nothing Then oldBmap.Dispose()
+                    Using g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(Me.mbmap)
                     g.Clear(Color.FromKnownColor(KnownColor.Control))
                     DrawXAxis(g)
                     DrawYAxis(g)
+                    End Using
 
                 Catch ex As Exception
                     MessageBox.Show("Error in DrawBasicGraph" + vbNewLine + ex.ToString(), "Exception Handler", System.Windows.Forms.MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -602,7 +604,7 @@ Namespace MT8855x.TestSet.BlueAudio
                 yFormat = "{0:N1}"
                 noDecimals = False
 
-                TickNum = Convert.ToString(Me.mYAxis.tick)
+                TickNum = Convert.ToString(Me.mYAxis.tick, System.Globalization.CultureInfo.InvariantCulture)
                 ' The tick's decimal places set the label format: 0.25 gives N2 and 2.5 gives N1.
                 ' With a whole tick such as 5, noDecimals stays False, labels use CStr, and N1
                 ' serves only the rounding below.
@@ -665,13 +667,15 @@ Namespace MT8855x.TestSet.BlueAudio
             Private Sub UpdateBarGraph()
 
                 Try
+                    Dim oldBmap As Bitmap = Me.mbmap
                     Me.mbmap = New Bitmap(Me.mGraphBox.width, Me.mGraphBox.height)
-                    Dim g As Graphics
-                    g = Graphics.FromImage(Me.mbmap)
+                    If oldBmap IsNot Nothing Then oldBmap.Dispose()
+                    Using g As Graphics = Graphics.FromImage(Me.mbmap)
                     g.Clear(Color.FromKnownColor(KnownColor.Control))
                     DrawXAxis(g)
                     AutoScaleBarGraph(g)
                     DrawBars(g, False)
+                    End Using
 
                 Catch ex As Exception
                     MessageBox.Show("Error in DrawBasicGraph" + vbNewLine + ex.ToString(), "Exception Handler", System.Windows.Forms.MessageBoxButtons.OK, MessageBoxIcon.Error)
