@@ -63,7 +63,7 @@ Public Class EnableOptionForm
         End If
 
         optionCount = 0
-        ReDim options(0 To mEnabledOptions.Count)
+        ReDim options(0 To mEnabledOptions.Count - 1)
         For Each option_Renamed As UShort In mEnabledOptions
             options(optionCount) = String.Format("{0}" & vbTab & "{1}", option_Renamed, TestSetOptions.GetDescription(option_Renamed))
             optionCount = optionCount + 1
