@@ -324,6 +324,7 @@ Partial Public Class MainForm
     End If
     Dim form As AboutForm = New AboutForm(mBlueAudioVersionInfo, mActiveTestSetVersionInfo, enabledOptions) 'mtest set versioninfo
     form.ShowDialog()
+    form.Dispose()
     form = Nothing
   End Sub
 
