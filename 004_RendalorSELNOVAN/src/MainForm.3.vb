@@ -144,6 +144,7 @@ Partial Class MainForm
 
     ' ShowDialog blocks until the dialog closes, so the reference is cleared only afterwards.
     dutSettingsForm.ShowDialog()
+    dutSettingsForm.Dispose()
 
     dutSettingsForm = Nothing
 
@@ -942,6 +943,7 @@ Partial Class MainForm
 
     waitFormInst.UseWaitCursor = False
     waitFormInst.Hide()
+    waitFormInst.Dispose()
   End Sub
 #End Region
 
@@ -976,6 +978,10 @@ Partial Class MainForm
     OnLogControlRequested(logControlArgs)
 
     ' now create the LogControlForm
+    If mDebugLogControl IsNot Nothing Then
+      RemoveHandler mDebugLogControl.LoggingControlRequested, AddressOf LogControlHandlingMethod
+      mDebugLogControl.Dispose()
+    End If
     mDebugLogControl = New LogControlForm(logControlArgs)
 
 
