@@ -244,6 +244,7 @@ Partial Public Class MainForm
         autoTestReportViewer = New AutoTestReportViewer(xmlFilePath)
         ' Blocks until the report viewer is closed.
         autoTestReportViewer.ShowDialog()
+        autoTestReportViewer.Dispose()
     End Sub
 
     Public Sub DisplayError(ByVal errorReference As String, ByVal errorDescription As String, ByVal errorCorrectiveAction As String)
@@ -253,6 +254,7 @@ Partial Public Class MainForm
         Dim errorReportForm As ErrorReportForm
         errorReportForm = New ErrorReportForm(errorReference, errorDescription, errorCorrectiveAction)
         errorReportForm.ShowDialog()
+        errorReportForm.Dispose()
 
         errorReportForm = Nothing
     End Sub
