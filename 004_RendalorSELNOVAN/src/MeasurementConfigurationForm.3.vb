@@ -403,7 +403,14 @@ Partial Public Class MeasurementConfigurationForm
     Private Function CompactPath(ByVal path As String, ByVal maxWidth As Int32) As String
         Dim SB As StringBuilder
         SB = New StringBuilder(path)
-        PathCompactPath(GetWindowDC(SettingsTab.Handle), SB, maxWidth)
+        Using g As Graphics = Graphics.FromHwnd(SettingsTab.Handle)
+            Dim hdc As IntPtr = g.GetHdc()
+            Try
+                PathCompactPath(hdc, SB, maxWidth)
+            Finally
+                g.ReleaseHdc(hdc)
+            End Try
+        End Using
         Return SB.ToString()
     End Function
 
