@@ -87,22 +87,22 @@ Partial Class MeasurementConfigurationForm
         Dim precisionvalue As Double
         Dim truncatedvalue As String
         If (mMeasurementConfiguration.thdPlusNMeasurementConfiguration.resultUnits <> Units) Then
-            ' Double.Parse reads the raw text the limit box writes on each keystroke, in the
-            ' current culture. Non-numeric or empty text throws here, before the units or the
-            ' limit are changed.
-            upperLimit = Double.Parse(mMeasurementConfiguration.thdPlusNMeasurementLimits.upperLimit)
-            If Units = SelnovanServer.TestSet.MT8855.ThdMeasurementResultUnits.dB Then
-                'originally percent, converting to "dB"
-                precisionvalue = (20.0 * Math.Log10((upperLimit / 100.0)))
-                ' The limit is stored as text rounded to one decimal place, so the stored value
-                ' and not the exact one is what a later conversion starts from.
-                truncatedvalue = String.Format(CONST_DECIMAL_PLACES_DB, precisionvalue)
-                mMeasurementConfiguration.thdPlusNMeasurementLimits.upperLimit = truncatedvalue 'save into config
-            Else
-                'originally in "dB", converting to "%"
-                precisionvalue = (100.0 * ((Math.Pow(10.0, (upperLimit / 20.0)))))
-                truncatedvalue = String.Format(CONST_DECIMAL_PLACES, precisionvalue)
-                mMeasurementConfiguration.thdPlusNMeasurementLimits.upperLimit = truncatedvalue 'save into config
+            ' Double.TryParse reads the raw text the limit box writes on each keystroke, in the
+            ' current culture. Non-numeric or empty text is left as it is and only the units change.
+            If Double.TryParse(mMeasurementConfiguration.thdPlusNMeasurementLimits.upperLimit, upperLimit) Then
+                If Units = SelnovanServer.TestSet.MT8855.ThdMeasurementResultUnits.dB Then
+                    'originally percent, converting to "dB"
+                    precisionvalue = (20.0 * Math.Log10((upperLimit / 100.0)))
+                    ' The limit is stored as text rounded to one decimal place, so the stored value
+                    ' and not the exact one is what a later conversion starts from.
+                    truncatedvalue = String.Format(CONST_DECIMAL_PLACES_DB, precisionvalue)
+                    mMeasurementConfiguration.thdPlusNMeasurementLimits.upperLimit = truncatedvalue 'save into config
+                Else
+                    'originally in "dB", converting to "%"
+                    precisionvalue = (100.0 * ((Math.Pow(10.0, (upperLimit / 20.0)))))
+                    truncatedvalue = String.Format(CONST_DECIMAL_PLACES, precisionvalue)
+                    mMeasurementConfiguration.thdPlusNMeasurementLimits.upperLimit = truncatedvalue 'save into config
+                End If
             End If
             ' This must be set before the limits table is rebuilt, because CreateTHDplusNLimits
             ' picks the unit label from resultUnits.
@@ -230,20 +230,19 @@ Partial Class MeasurementConfigurationForm
         ' convert the limit again.
         If (mMeasurementConfiguration.thdMeasurementConfiguration.resultUnits <> Units) Then
 
-            ' This throws on non-numeric limit text, and in that case the units and the limit are
-            ' left as they were.
-            upperLimit = Double.Parse(mMeasurementConfiguration.thdMeasurementLimits.upperLimit)
-
-            If Units = SelnovanServer.TestSet.MT8855.ThdMeasurementResultUnits.dB Then
-                'originally percent, converting to "dB"
-                precisionvalue = (20.0 * Math.Log10((upperLimit / 100.0)))
-                truncatedvalue = String.Format(CONST_DECIMAL_PLACES_DB, precisionvalue)
-                mMeasurementConfiguration.thdMeasurementLimits.upperLimit = truncatedvalue 'save into config
-            Else
-                'originally in "dB", converting to "%"
-                precisionvalue = (100.0 * ((Math.Pow(10.0, (upperLimit / 20.0)))))
-                truncatedvalue = String.Format(CONST_DECIMAL_PLACES, precisionvalue)
-                mMeasurementConfiguration.thdMeasurementLimits.upperLimit = truncatedvalue 'save into config
+            ' Non-numeric limit text is left as it is and only the units change.
+            If Double.TryParse(mMeasurementConfiguration.thdMeasurementLimits.upperLimit, upperLimit) Then
+                If Units = SelnovanServer.TestSet.MT8855.ThdMeasurementResultUnits.dB Then
+                    'originally percent, converting to "dB"
+                    precisionvalue = (20.0 * Math.Log10((upperLimit / 100.0)))
+                    truncatedvalue = String.Format(CONST_DECIMAL_PLACES_DB, precisionvalue)
+                    mMeasurementConfiguration.thdMeasurementLimits.upperLimit = truncatedvalue 'save into config
+                Else
+                    'originally in "dB", converting to "%"
+                    precisionvalue = (100.0 * ((Math.Pow(10.0, (upperLimit / 20.0)))))
+                    truncatedvalue = String.Format(CONST_DECIMAL_PLACES, precisionvalue)
+                    mMeasurementConfiguration.thdMeasurementLimits.upperLimit = truncatedvalue 'save into config
+                End If
             End If
             ' Set before CreateTHDLimits runs so the rebuilt unit label matches the converted
             ' value.
