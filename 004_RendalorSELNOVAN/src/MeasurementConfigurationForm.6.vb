@@ -392,16 +392,19 @@ Partial Public Class MeasurementConfigurationForm
             .frequency4UpperLimit = LevelLimitCfg.TableRow(4)(2).Text
 
             ' Only one pair of reference frequency limits is read: row 7 for analogue input or row
-            ' 8 for Bluetooth input. The other pair keeps whatever a new LevelMeasurementLimits
-            ' holds, not the stored value.
+            ' 8 for Bluetooth input. The other pair keeps the stored value.
             If Me.FindReferenceFrequencyLevelValuesToUse(mBluetoothConnectionEnabled, mBluetoothProfileConfiguration) = False Then
                 ' Analogue input case
                 .referenceFrequencyLowerLimitAnalogue = LevelLimitCfg.TableRow(7)(1).Text
                 .referenceFrequencyUpperLimitAnalogue = LevelLimitCfg.TableRow(7)(2).Text
+                .referenceFrequencyLowerLimitBluetooth = mMeasurementConfiguration.levelMeasurementLimits.referenceFrequencyLowerLimitBluetooth
+                .referenceFrequencyUpperLimitBluetooth = mMeasurementConfiguration.levelMeasurementLimits.referenceFrequencyUpperLimitBluetooth
             Else
                 ' Bluetooth input case
                 .referenceFrequencyLowerLimitBluetooth = LevelLimitCfg.TableRow(8)(1).Text
                 .referenceFrequencyUpperLimitBluetooth = LevelLimitCfg.TableRow(8)(2).Text
+                .referenceFrequencyLowerLimitAnalogue = mMeasurementConfiguration.levelMeasurementLimits.referenceFrequencyLowerLimitAnalogue
+                .referenceFrequencyUpperLimitAnalogue = mMeasurementConfiguration.levelMeasurementLimits.referenceFrequencyUpperLimitAnalogue
             End If
         End With
 
