@@ -230,11 +230,11 @@ Public Class MeasurementControlForm
 
         AddHandler mBluetoothProfileConfigurationForm.BluetoothProfileConfigurationUpdated, AddressOf BluetoothProfileConfigurationUpdatedEventHandlingMethod
 
-        ' Only an OK result copies the profile back into this form and clears the field.
+        ' Only an OK result copies the profile back into this form.
         If mBluetoothProfileConfigurationForm.ShowDialog() = DialogResult.OK Then
             mBluetoothProfileConfiguration = mBluetoothProfileConfigurationForm.BluetoothProfileConfiguration
-            mBluetoothProfileConfigurationForm = Nothing
         End If
+        mBluetoothProfileConfigurationForm = Nothing
 
     End Sub
 
@@ -635,6 +635,8 @@ Public Class MeasurementControlForm
 
         TestPlanTreeView.Refresh()
 
+        If TestPlanTreeView.SelectedNode Is Nothing Then Exit Sub
+
         'Check Node Type
         Select Case CInt(TestPlanTreeView.SelectedNode.Tag)
 
@@ -720,7 +722,7 @@ Public Class MeasurementControlForm
     Private Sub TestCaseCopyFromManualTestSettingsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TestCaseCopyFromManualTestToolStripMenuItem.Click
 
         'Get selected test case config
-        Dim currentTestCaseConfig As UserInterfaceBase.TestCaseConfiguration = mTestPlanConfiguration.testCases(TestPlanTreeView.SelectedNode.Parent.Index)
+        Dim currentTestCaseConfig As UserInterfaceBase.TestCaseConfiguration = mTestPlanConfiguration.testCases(TestPlanTreeView.SelectedNode.Index)
 
         'Raise event
         Dim eventArgs As New TestPlanEditTestCaseRequestedEventArgs(TestPlanEditTestCaseRequestedEventArgs.EditOperationType.CopyFromManualTestSettings, _
@@ -735,7 +737,7 @@ Public Class MeasurementControlForm
     Private Sub TestCaseCopyToManualTestToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TestCaseCopyToManualTestToolStripMenuItem.Click
 
         'Get selected test case config
-        Dim currentTestCaseConfig As UserInterfaceBase.TestCaseConfiguration = mTestPlanConfiguration.testCases(TestPlanTreeView.SelectedNode.Parent.Index)
+        Dim currentTestCaseConfig As UserInterfaceBase.TestCaseConfiguration = mTestPlanConfiguration.testCases(TestPlanTreeView.SelectedNode.Index)
 
         'Raise event
         Dim eventArgs As New TestPlanEditTestCaseRequestedEventArgs(TestPlanEditTestCaseRequestedEventArgs.EditOperationType.CopyToManualTestSettings, _
@@ -1009,6 +1011,7 @@ Public Class MeasurementControlForm
 
                 Dim bgBrush As SolidBrush = New SolidBrush(nodeOverlayBackColor)
                 e.Graphics.FillRectangle(bgBrush, newBounds)
+                bgBrush.Dispose()
 
                 'draw the connecting lines
                 If (CInt(e.Node.Tag) <> MeasurementControlForm.TestPlanNodeType.TestPlan) Then
@@ -1059,6 +1062,7 @@ Public Class MeasurementControlForm
 
                     'draw the vertical line between the test plan and test case
                     e.Graphics.DrawLine(linePen, newBounds.X - 46, newBounds.Y, newBounds.X - 46, newBounds.Y + newBounds.Height)
+                    linePen.Dispose()
 
                 End If
 
@@ -1445,7 +1449,7 @@ Public Class MeasurementControlForm
 
                 testCaseChildNodeCount += 1
                 If testCaseMainNode.Nodes.Count >= testCaseChildNodeCount Then
-                    testCaseChildNode = testPlanNode.Nodes(testCaseChildNodeCount - 1)
+                    testCaseChildNode = testCaseMainNode.Nodes(testCaseChildNodeCount - 1)
                 Else
                     testCaseChildNode = New TreeNode
                     testCaseMainNode.Nodes.Add(testCaseChildNode)
