@@ -446,19 +446,27 @@ Public Class NumericResultsForm
         ' Resize form components
         If (Screen.PrimaryScreen.Bounds.Height > 900) Then ' This decides the resolution of the screen and 
             ' sets the border size in percent of the screen
-            mDataGridViewLabelFont = New Font(mDataGridViewFontType, mHighResolutionDataGridViewLabelFontSize, FontStyle.Bold)
-            ' New fonts are created on every resize. Cells styled earlier keep the Font they were
+            If (mDataGridViewLabelFont.Size <> mHighResolutionDataGridViewLabelFontSize) Then
+                mDataGridViewLabelFont = New Font(mDataGridViewFontType, mHighResolutionDataGridViewLabelFontSize, FontStyle.Bold)
+            End If
+            ' New fonts are created only when the size changes. Cells styled earlier keep the Font they were
             ' given until the next result update restyles them. Row template heights were set once
             ' from the constructor-time font and do not follow this change.
-            mDataGridViewResultFont = New Font(mDataGridViewFontType, mHighResolutionDataGridViewResultFontSize, FontStyle.Bold)
+            If (mDataGridViewResultFont.Size <> mHighResolutionDataGridViewResultFontSize) Then
+                mDataGridViewResultFont = New Font(mDataGridViewFontType, mHighResolutionDataGridViewResultFontSize, FontStyle.Bold)
+            End If
             ' At the designer size of 678x247 on a tall screen, the top margin is 247/100*3 = 7.41
             ' and becomes 7. The left border is 6.78 and also becomes 7. CType to Integer rounds
             ' halves to even.
             gbMeasResultsTop = CType((Me.ClientSize.Height / 100) * 3, Integer)
             leftBorder = CType((Me.ClientSize.Width / 100) * 1, Integer)
         Else
-            mDataGridViewLabelFont = New Font(mDataGridViewFontType, mLowResolutionDataGridViewLabelFontSize, FontStyle.Bold)
-            mDataGridViewResultFont = New Font(mDataGridViewFontType, mLowResolutionDataGridViewResultFontSize, FontStyle.Bold)
+            If (mDataGridViewLabelFont.Size <> mLowResolutionDataGridViewLabelFontSize) Then
+                mDataGridViewLabelFont = New Font(mDataGridViewFontType, mLowResolutionDataGridViewLabelFontSize, FontStyle.Bold)
+            End If
+            If (mDataGridViewResultFont.Size <> mLowResolutionDataGridViewResultFontSize) Then
+                mDataGridViewResultFont = New Font(mDataGridViewFontType, mLowResolutionDataGridViewResultFontSize, FontStyle.Bold)
+            End If
             gbMeasResultsTop = CType((Me.ClientSize.Height / 100) * 0.5, Integer)
             leftBorder = CType((Me.ClientSize.Width / 100) * 0.5, Integer)
         End If
@@ -601,7 +609,7 @@ Public Class NumericResultsForm
             Case PesqMeasurementStatus.InvalidPesqDegInputTooLong
                 lines(0) = "Degraded signal is too long."
             Case PesqMeasurementStatus.InvalidPesqTestInputTooLong
-                lines(0) = "Reference signal is too long."
+                lines(0) = "Test signal is too long."
             Case PesqMeasurementStatus.InvalidPesqSpeechActivity
                 lines(0) = "Speech activity too different."
             Case PesqMeasurementStatus.InvalidPesqSignalLength
@@ -634,6 +642,7 @@ Public Class NumericResultsForm
         ' The height is measured from the first line only. For example, a 14.5-pixel line gives
         ' CType(29.0) = 29 pixels for two lines.
         lineHeight = g.MeasureString(lines(0), PesqWarningTextBox.Font).Height
+        g.Dispose()
         PesqWarningTextBox.Height = CType((PesqWarningTextBox.Lines.Length * lineHeight), Integer)
         PesqWarningTextBox.Width = PesqMeasurementResultDataGridView.Width
         PesqWarningTextBox.Left = PesqMeasurementResultDataGridView.Left
