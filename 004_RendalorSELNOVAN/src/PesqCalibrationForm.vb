@@ -54,6 +54,7 @@ Public Class PesqCalibrationForm
     Private mCalSaved As Boolean = True
     Private mManualCalVoltage As Single = 1.0
     Private mCalRunning As Boolean = False
+    Private mCalWasAutomatic As Boolean = False
 
     Private mAutoCalToolTipIsShown As Boolean = False
 
@@ -544,8 +545,8 @@ Public Class PesqCalibrationForm
             fileName = New System.Text.StringBuilder(saveCalFileDialog.FileName)
 
             Dim status As StatusCode
-            ' The event is chosen from the radio button state at save time.
-            If AutoCalRadioButton.Checked = True Then
+            ' The event is chosen from the mode of the run that produced the result.
+            If mCalWasAutomatic = True Then
                 RaiseEvent SaveAutomaticPesqCalibration(fileName.ToString(), status)
             Else
                 RaiseEvent SaveManualPesqCalibration(fileName.ToString(), status)
@@ -644,6 +645,7 @@ Public Class PesqCalibrationForm
                 ' A valid result is the only outcome that makes the data unsaved, which arms the
                 ' prompt in DataNeedsToBeSaved.
                 mCalSaved = False
+                mCalWasAutomatic = automaticCal
 
                 SaveButton.Enabled = True
 
