@@ -250,6 +250,7 @@ Public Class TestSetConfigurationForm
         mTestSetConfiguration.microphoneCalibrationFilePath = mCalibrationForm.CalibrationFilePath
 
         ' mCalibrationForm is only non-Nothing while a calibration dialog is open.
+        mCalibrationForm.Dispose()
         mCalibrationForm = Nothing
     End Sub
 
@@ -270,6 +271,7 @@ Public Class TestSetConfigurationForm
         ' carried into ReadDialog through mTestSetConfiguration.
         mTestSetConfiguration.speakerCalibrationFilePath = mCalibrationForm.CalibrationFilePath
 
+        mCalibrationForm.Dispose()
         mCalibrationForm = Nothing
     End Sub
     Private Sub CalibrationDataRequestedHandlingMethod(ByVal sender As Object, ByVal e As CalibrationEventArgs)
@@ -894,10 +896,10 @@ Public Class TestSetConfigurationForm
             'Save the selected line input range
             returnTestSetConfiguration.lineInInputRange = inputRange
             returnTestSetConfiguration.lineInManualInputRange = manualInputRange
-        Else
+        ElseIf MicrophoneInputSourceRadioButton.Checked Then
             'Save the selected microphone input range
             returnTestSetConfiguration.microphoneInputRange = inputRange
-            ' Both Mic and Off store the range in the microphone fields. Only Line input uses the
+            ' Only Mic input stores the range in the microphone fields. Only Line input uses the
             ' line-in fields.
             returnTestSetConfiguration.microphoneManualInputRange = manualInputRange
         End If
