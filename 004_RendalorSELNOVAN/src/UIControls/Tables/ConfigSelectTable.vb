@@ -196,14 +196,15 @@ Public Class ConfigSelectTable
     ' control font, if it exists. Otherwise leave as the default control font.
     '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
     Private Sub SetDefaultFont()
-        Dim fonts = New Drawing.Text.InstalledFontCollection
-        For Each family As FontFamily In fonts.Families
-            If family.Name = DEFAULT_FONT Then
-                ' If the font is not installed, the inherited control font stays.
-                Me.Font = New Font(family.Name, 8.25!, FontStyle.Regular)
-                Exit For
-            End If
-        Next
+        Using fonts As New Drawing.Text.InstalledFontCollection
+            For Each family As FontFamily In fonts.Families
+                If family.Name = DEFAULT_FONT Then
+                    ' If the font is not installed, the inherited control font stays.
+                    Me.Font = New Font(family.Name, 8.25!, FontStyle.Regular)
+                    Exit For
+                End If
+            Next
+        End Using
     End Sub
 
     Private Sub LayoutTable()
@@ -214,6 +215,9 @@ Public Class ConfigSelectTable
         TableLayoutPanel.RowCount = 0
         TableLayoutPanel.ColumnStyles.Clear()
         TableLayoutPanel.ColumnCount = 3
+        For ii As Integer = TableLayoutPanel.Controls.Count - 1 To 0 Step -1
+            TableLayoutPanel.Controls(ii).Dispose()
+        Next
         TableLayoutPanel.Controls.Clear()
 
         ' The title row must be added first so that it takes row 0 and data row n lands at table
@@ -478,6 +482,8 @@ Public Class ConfigSelectTable
 
         ' Only the list is replaced; the displayed rows stay until DrawTable is called.
         mRows = New List(Of ConfigRow)
+        mSelected = False
+        mSelectedRow = 0
 
         Me.Refresh()
     End Sub
