@@ -221,6 +221,8 @@ Namespace UIControls.Tables
                     Exit For
                 End If
             Next
+
+            installedFonts.Dispose()
         End Sub
 
         ''' <summary>
@@ -230,8 +232,9 @@ Namespace UIControls.Tables
         Public Sub ClearTable()
             'Set the general table properties
             mTable.BackColor = Color.LightYellow
-            ' mRows is not emptied here. Rows already added stay in TableRows even though their
-            ' cells leave the grid, and ReDrawTable relies on that to put them back.
+            ' mRows is emptied here along with the grid. ReDrawTable keeps its own copy of the
+            ' rows to put them back.
+            mRows.Clear()
             mTable.GrowStyle = TableLayoutPanelGrowStyle.AddRows
             mTable.RowStyles.Clear()
             ' The row count restarts at 0. CreateTitleRow raises it to 1 for the title row, so
@@ -261,9 +264,11 @@ Namespace UIControls.Tables
         Private Sub ReDrawTable()
             Dim row As Integer
             Dim col As Integer
+            Dim savedRows As New List(Of TableRow)(mRows)
 
             'Clear the table back to its initial state
             ClearTable()
+            mRows.AddRange(savedRows)
 
             'Redraw the columns
             For row = 0 To mRows.Count - 1
@@ -400,6 +405,7 @@ Namespace UIControls.Tables
                 ' A Nothing entry is shown as the blank "---" label cell.
                 If cell Is Nothing Then
                     cell = New TableCell
+                    rowInfo.CellList.Item(col) = cell
                 End If
 
                 ' Every cell takes the table font, replacing any font set on the control
@@ -524,6 +530,8 @@ Namespace UIControls.Tables
                         ' differs from it, so SelectRow sets the flag directly.
                         SelectedRow = rowIndex - 1
                     End If
+                ElseIf SelectedRow > rowIndex Then
+                    mSelectedRow -= 1
                 End If
             End If
 
@@ -606,11 +614,11 @@ Namespace UIControls.Tables
         Public Sub DeSelectRow()
             Dim currentRow As TableRow
 
-            ' Clears only the rows' Selected flags. mSelected and mSelectedRow are left as they
-            ' are.
+            ' Clears the rows' Selected flags and mSelected. mSelectedRow is left as it is.
             For Each currentRow In mRows
                 currentRow.Selected = False
             Next
+            mSelected = False
 
             ColourRows()
         End Sub
