@@ -2,8 +2,11 @@ Public Class WaitForm
 
     Private Sub frmWait_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Every close request, including Close() from code, is cancelled, so this form can only be
-        ' hidden.
-        e.Cancel = True
+        ' hidden; only Windows shutdown/logoff and application exit are let through.
+        If e.CloseReason <> System.Windows.Forms.CloseReason.WindowsShutDown AndAlso _
+           e.CloseReason <> System.Windows.Forms.CloseReason.ApplicationExitCall Then
+            e.Cancel = True
+        End If
     End Sub
 
     Private Sub WaitForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
