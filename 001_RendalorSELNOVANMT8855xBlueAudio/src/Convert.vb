@@ -269,7 +269,6 @@ Partial Public Class Convert
             ' 255 is stored for unparseable averaging counts. No invalid entry is added, so
             ' status depends only on the frequency checks above.
             mt8855LevelMeasurementConfiguration.averagingNumber = 255
-            status = ConversionStatus.Success
         End Try
         mt8855LevelMeasurementConfiguration.limitCheckingEnabled = uiLevelMeasurementConfiguration.limitCheckingEnabled
         Return status
