@@ -112,7 +112,7 @@ Public Class ConnectDUTTCUnit
     ''' handles the same as Failed.
     ''' </summary>
     Private Sub Finished(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs)
-        If mFailed Then
+        If mFailed OrElse e.Error IsNot Nothing Then
             RaiseEvent StatusEvent(Me, New TestCaseUnitStatusEventArgs(TestCaseUnitStatusType.Failed, 0, vbTab & "@ER[Failed]."))
         ElseIf mConnected Then
             RaiseEvent StatusEvent(Me, New TestCaseUnitStatusEventArgs(TestCaseUnitStatusType.Completed, 0, vbTab & "Connected."))

@@ -154,7 +154,7 @@ Public Class PerformInquiryTCUnit
         ' Precedence is failure, then Stop, then inquiry complete, then the instrument's timeout.
         ' A Cancelled update after CancelInquiry sets mInquiryComplete, so the completed branch
         ' is skipped when the unit was stopped.
-        If mFailed Then
+        If mFailed OrElse e.Error IsNot Nothing Then
             RaiseEvent StatusEvent(Me, _
                                     New TestCaseUnitStatusEventArgs( _
                                     TestCaseUnitStatusType.Failed, _

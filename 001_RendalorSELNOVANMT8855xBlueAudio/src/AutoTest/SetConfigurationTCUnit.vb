@@ -97,7 +97,7 @@ Public Class SetConfigurationTCUnit
     Private Sub Finished(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
         ' Failure outranks Stop. A Stop that arrives while the configuration succeeds is still
         ' reported as Stopped, not Configured.
-        If mFailed Then
+        If mFailed OrElse e.Error IsNot Nothing Then
             RaiseEvent StatusEvent(Me, _
                                     New TestCaseUnitStatusEventArgs( _
                                     TestCaseUnitStatusType.Failed, _

@@ -272,7 +272,7 @@ Namespace AutoTest
         ''' failed or stopped runs are trimmed. A completed run keeps every entry.
         ''' </summary>
         Private Sub Finished(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
-            If mFailed Then
+            If mFailed OrElse e.Error IsNot Nothing Then
 
                 RemoveUnusedTestResults()
 
@@ -283,8 +283,7 @@ Namespace AutoTest
             ElseIf mMeasurementsComplete Then
                 RaiseEvent StatusEvent(Me, New TestCaseUnitStatusEventArgs(TestCaseUnitStatusType.Completed, 0, Chr(9) & "Completed."))
             Else
-                ' Reached when the worker ended with none of the three flags set, for example when
-                ' DoWork threw.
+                ' Reached when the worker ended with none of the three flags set.
                 Throw New Exception("Unknown state of StartMeasurementITCUnit")
             End If
         End Sub
