@@ -408,6 +408,10 @@ Public Class AutoTestTests
                       CType(Member(form, "FromDateTextBox"), TextBox).Text = String.Format("{0}/{1}/{2}", tomorrow.Day, tomorrow.Month, tomorrow.Year)
                       Assert.True(form.ValidateChildren())
                       found.Add(query())
+                      ' The format the form asks for, with leading zeros.
+                      CType(Member(form, "FromDateTextBox"), TextBox).Text = "01/01/2000"
+                      Assert.True(form.ValidateChildren())
+                      found.Add(query())
                     End Sub)
       Assert.All(boxes.Shown, Sub(box) Assert.StartsWith("Query Database: Query has returned", box))
     End Using
@@ -416,7 +420,8 @@ Public Class AutoTestTests
                   "Query Database: Query has returned 1 reports Failed@N/A",
                   "Query Database: Query has returned 0 reports ",
                   "Query Database: Query has returned 0 reports ",
-                  "Query Database: Query has returned 0 reports "}, found)
+                  "Query Database: Query has returned 0 reports ",
+                  "Query Database: Query has returned 2 reports Failed@N/A,Passed@N/A"}, found)
     File.Delete(open.FilePath)
   End Sub
 

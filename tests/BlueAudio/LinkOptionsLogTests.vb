@@ -86,16 +86,18 @@ Public Class LinkOptionsLogTests
   <Fact>
   Public Sub CancelInquiryStopsTheSearch()
     Configure(MT8855.BluetoothDutAddressSource.Inquiry)
-    Dim connectOffered As Boolean = True
+    Dim connectOffered As Boolean = True, closeOffered As Boolean
     OnDialog(Of DutBluetoothInfoListDisplayForm)(Sub(d)
                                                     Dim action As Button = Find(Of Button)(d, "ActionButton")
                                                     Click(d, "ActionButton")
                                                     Wait(Function() action.Text = "Connect", 6)
                                                     connectOffered = action.Enabled
+                                                    closeOffered = Find(Of Button)(d, "CloseButton").Enabled
                                                     d.Close()
                                                   End Sub)
     Click(Panel, "BluetoothConnectionButton")
     Assert.False(connectOffered)
+    Assert.True(closeOffered)
     Assert.Equal(MT8855.BluetoothConnectionState.Disconnected, mUnit.ConnectionState)
   End Sub
 

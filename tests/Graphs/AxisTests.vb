@@ -7,6 +7,7 @@ Public Class AxisTests
   Public Sub StepSizeSnapsToOneTwoFiveTimesAPowerOfTen()
     Assert.Equal(20.0, GraphFunctions.CalcStepSize(100, 7), 9)
     Assert.Equal(50.0, GraphFunctions.CalcStepSize(100, 3), 9)
+    Assert.Equal(10.0, GraphFunctions.CalcStepSize(100, 10), 9)
   End Sub
 
   <Fact>
