@@ -272,7 +272,7 @@ Namespace AutoTest
         ''' failed or stopped runs are trimmed. A completed run keeps every entry.
         ''' </summary>
         Private Sub Finished(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
-            If mFailed Then
+            If mFailed OrElse e.Error IsNot Nothing Then
 
                 RemoveUnusedTestResults()
 
@@ -283,8 +283,7 @@ Namespace AutoTest
             ElseIf mMeasurementsComplete Then
                 RaiseEvent StatusEvent(Me, New TestCaseUnitStatusEventArgs(TestCaseUnitStatusType.Completed, 0, Chr(9) & "Completed."))
             Else
-                ' Reached when the worker ended with none of the three flags set, for example when
-                ' DoWork threw.
+                ' Reached when the worker ended with none of the three flags set.
                 Throw New Exception("Unknown state of StartMeasurementITCUnit")
             End If
         End Sub
@@ -415,7 +414,9 @@ Namespace AutoTest
             ' Round n fills list entry n-1. mCurrentLoopCount has just been incremented, so this
             ' moves to the entry for the round about to start. For example, after round 1 ends the
             ' count is 2 and entry 1 becomes current.
-            mTestResult = mTestResultList.Item(mCurrentLoopCount - 1)
+            If mCurrentLoopCount <= mLoopCounter Then
+                mTestResult = mTestResultList.Item(mCurrentLoopCount - 1)
+            End If
         End Sub
 
 #Region "IDisposable Support"
