@@ -312,8 +312,8 @@ Public Class MainForm
         End Select
     End Sub
 
-    Private Sub AsyncArmFlash(ByVal idx As Object)
-        Dim serial As String = CType(idx, String)
+    Private Sub AsyncArmFlash(ByVal serialObj As Object)
+        Dim serial As String = CType(serialObj, String)
 
         Dim statusCode As MT8855.StatusCode = mTestSets.Item(serial).BootLoadArm(ReadText(FilePathTextBox))
         If ReadText(mStatus.Item(serial)) <> END_TEXT Then
@@ -325,8 +325,8 @@ Public Class MainForm
             tasks(serial) = True
         End SyncLock
     End Sub
-    Private Sub AsyncBC05Flash(ByVal idx As Object)
-        Dim serial As String = CType(idx, String)
+    Private Sub AsyncBC05Flash(ByVal serialObj As Object)
+        Dim serial As String = CType(serialObj, String)
 
         Dim statusCode As MT8855.StatusCode = mTestSets.Item(serial).BootLoadBC05(ReadText(FilePathTextBox))
         If ReadText(mStatus.Item(serial)) <> END_TEXT Then

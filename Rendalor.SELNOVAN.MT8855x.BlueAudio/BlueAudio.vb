@@ -93,7 +93,7 @@ Partial Public Class BlueAudio
 
     Private Sub AddUIHandlers()
         AddHandler mUserInterface.CloseRequested, AddressOf CloseRequestedEventHandlingMethod
-        AddHandler mUserInterface.DisplayFirmwareLoader, AddressOf DisplayFirmwareLoaderEventHanldingMethod
+        AddHandler mUserInterface.DisplayFirmwareLoader, AddressOf DisplayFirmwareLoaderEventHandlingMethod
         AddHandler mUserInterface.FileLoadRequested, AddressOf FileLoadRequestedEventHandlingMethod
         AddHandler mUserInterface.FileSaveRequested, AddressOf FileSaveRequestedEventHandlingMethod
         AddHandler mUserInterface.SendAtCommandRequested, AddressOf SendAtCommandRequestedEventHandlingMethod
@@ -131,11 +131,11 @@ Partial Public Class BlueAudio
     ''' </summary>
     Private Sub UnhandledException(ByVal sender As Object, ByVal e As UnhandledExceptionEventArgs)
         mUserInterface.RemoveWaitMessage()
-        Dim eProject As Exception = CType(e.ExceptionObject, Exception)
-        If eProject.InnerException Is Nothing Then
-            mUserInterface.DisplayError("Unhandled Exception", eProject.Message, "")
+        Dim thrownException As Exception = CType(e.ExceptionObject, Exception)
+        If thrownException.InnerException Is Nothing Then
+            mUserInterface.DisplayError("Unhandled Exception", thrownException.Message, "")
         Else
-            mUserInterface.DisplayError("Unhandled Exception", eProject.InnerException.Message, "")
+            mUserInterface.DisplayError("Unhandled Exception", thrownException.InnerException.Message, "")
         End If
     End Sub
 
@@ -148,7 +148,7 @@ Partial Public Class BlueAudio
 
     End Sub
 
-    Private Sub DisplayFirmwareLoaderEventHanldingMethod()
+    Private Sub DisplayFirmwareLoaderEventHandlingMethod()
         Dim executablePath As String = String.Format("{0}\MT8855A Firmware Loader.exe", My.Application.Info.DirectoryPath)
         If Not System.IO.File.Exists(executablePath) Then
             mUserInterface.DisplayMessage("Firmware Loader", "The firmware loader application could not been found.", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

@@ -11,22 +11,21 @@ Partial Public Class Convert
     Private Shared Function ConvertMt8855ToUiFrequencyResponseMeasurementLimits(ByVal mt8855FrequencyResponseMeasurementLimits As MT8855.FrequencyResponseMeasurementLimits, ByRef uiFrequencyResponseMeasurementLimits As UserInterfaceBase.FrequencyResponseMeasurementLimits, ByRef invalidList As List(Of MT8855.InvalidSettingInfo)) As ConversionStatus
         Dim conversionStatus As ConversionStatus = ConversionStatus.Success
 
-        Dim frequencyUnits As UserInterfaceBase.MeasurementFrequencyUnits
-        ' These two hold the units chosen for the start and the stop frequency of the segment
-        ' being converted. They are reused for every segment, so each segment must be finished
-        ' before the next pair of calls.
-        Dim frequnits As UserInterfaceBase.MeasurementFrequencyUnits
-        ConvertMt8855ToUiMeasurementFrequency(mt8855FrequencyResponseMeasurementLimits.UpperSegment1StartFrequency, frequencyUnits, uiFrequencyResponseMeasurementLimits.upperSegment1StartFrequency)
-        ConvertMt8855ToUiMeasurementFrequency(mt8855FrequencyResponseMeasurementLimits.UpperSegment1StopFrequency, frequnits, uiFrequencyResponseMeasurementLimits.upperSegment1StopFrequency)
+        Dim startUnits As UserInterfaceBase.MeasurementFrequencyUnits
+        ' startUnits and stopUnits are reused for every segment, so each segment must be
+        ' finished before the next pair of calls.
+        Dim stopUnits As UserInterfaceBase.MeasurementFrequencyUnits
+        ConvertMt8855ToUiMeasurementFrequency(mt8855FrequencyResponseMeasurementLimits.UpperSegment1StartFrequency, startUnits, uiFrequencyResponseMeasurementLimits.upperSegment1StartFrequency)
+        ConvertMt8855ToUiMeasurementFrequency(mt8855FrequencyResponseMeasurementLimits.UpperSegment1StopFrequency, stopUnits, uiFrequencyResponseMeasurementLimits.upperSegment1StopFrequency)
         ' A segment has one frequency units field, and it takes the stop frequency's units.
         ' The start value is then made to agree with that.
-        uiFrequencyResponseMeasurementLimits.upperSegment1FrequencyUnits = frequnits
+        uiFrequencyResponseMeasurementLimits.upperSegment1FrequencyUnits = stopUnits
         ' Start and stop are converted separately and can come back in different units. If the
         ' start came back in Hz and the stop in kHz, the start is rewritten from the raw
         ' instrument value divided by 1000. For example, 500 with a stop shown as "20" kHz
         ' becomes "0.5", so both read in kHz.
-        If (frequencyUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz And frequnits = UserInterfaceBase.MeasurementFrequencyUnits.KiloHertz) Then
-            If frequencyUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz Then
+        If (startUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz And stopUnits = UserInterfaceBase.MeasurementFrequencyUnits.KiloHertz) Then
+            If startUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz Then
                 uiFrequencyResponseMeasurementLimits.upperSegment1StartFrequency = (mt8855FrequencyResponseMeasurementLimits.UpperSegment1StartFrequency / 1000).ToString
             End If
         End If
@@ -37,11 +36,11 @@ Partial Public Class Convert
         uiFrequencyResponseMeasurementLimits.upperSegment1LimitUnits = UserInterfaceBase.MeasurementLevelUnits.dB
         ' This is the same start/stop unit alignment as segment 1, applied to the lower
         ' segment.
-        ConvertMt8855ToUiMeasurementFrequency(mt8855FrequencyResponseMeasurementLimits.LowerSegment1StartFrequency, frequencyUnits, uiFrequencyResponseMeasurementLimits.lowerSegment1StartFrequency)
-        ConvertMt8855ToUiMeasurementFrequency(mt8855FrequencyResponseMeasurementLimits.LowerSegment1StopFrequency, frequnits, uiFrequencyResponseMeasurementLimits.lowerSegment1StopFrequency)
-        uiFrequencyResponseMeasurementLimits.lowerSegment1FrequencyUnits = frequnits
-        If (frequencyUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz And frequnits = UserInterfaceBase.MeasurementFrequencyUnits.KiloHertz) Then
-            If frequencyUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz Then
+        ConvertMt8855ToUiMeasurementFrequency(mt8855FrequencyResponseMeasurementLimits.LowerSegment1StartFrequency, startUnits, uiFrequencyResponseMeasurementLimits.lowerSegment1StartFrequency)
+        ConvertMt8855ToUiMeasurementFrequency(mt8855FrequencyResponseMeasurementLimits.LowerSegment1StopFrequency, stopUnits, uiFrequencyResponseMeasurementLimits.lowerSegment1StopFrequency)
+        uiFrequencyResponseMeasurementLimits.lowerSegment1FrequencyUnits = stopUnits
+        If (startUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz And stopUnits = UserInterfaceBase.MeasurementFrequencyUnits.KiloHertz) Then
+            If startUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz Then
                 uiFrequencyResponseMeasurementLimits.lowerSegment1StartFrequency = (mt8855FrequencyResponseMeasurementLimits.LowerSegment1StartFrequency / 1000).ToString
             End If
         End If
@@ -52,22 +51,22 @@ Partial Public Class Convert
 
         ' This is the same pattern as segment 1, applied to the second upper and lower
         ' segments.
-        ConvertMt8855ToUiMeasurementFrequency(mt8855FrequencyResponseMeasurementLimits.UpperSegment2StartFrequency, frequencyUnits, uiFrequencyResponseMeasurementLimits.upperSegment2StartFrequency)
-        ConvertMt8855ToUiMeasurementFrequency(mt8855FrequencyResponseMeasurementLimits.UpperSegment2StopFrequency, frequnits, uiFrequencyResponseMeasurementLimits.upperSegment2StopFrequency)
-        uiFrequencyResponseMeasurementLimits.upperSegment2FrequencyUnits = frequnits
-        If (frequencyUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz And frequnits = UserInterfaceBase.MeasurementFrequencyUnits.KiloHertz) Then
-            If frequencyUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz Then
+        ConvertMt8855ToUiMeasurementFrequency(mt8855FrequencyResponseMeasurementLimits.UpperSegment2StartFrequency, startUnits, uiFrequencyResponseMeasurementLimits.upperSegment2StartFrequency)
+        ConvertMt8855ToUiMeasurementFrequency(mt8855FrequencyResponseMeasurementLimits.UpperSegment2StopFrequency, stopUnits, uiFrequencyResponseMeasurementLimits.upperSegment2StopFrequency)
+        uiFrequencyResponseMeasurementLimits.upperSegment2FrequencyUnits = stopUnits
+        If (startUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz And stopUnits = UserInterfaceBase.MeasurementFrequencyUnits.KiloHertz) Then
+            If startUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz Then
                 uiFrequencyResponseMeasurementLimits.upperSegment2StartFrequency = (mt8855FrequencyResponseMeasurementLimits.UpperSegment2StartFrequency / 1000).ToString
             End If
         End If
         uiFrequencyResponseMeasurementLimits.upperSegment2StartLimit = mt8855FrequencyResponseMeasurementLimits.UpperSegment2StartLimit.ToString
         uiFrequencyResponseMeasurementLimits.upperSegment2StopLimit = mt8855FrequencyResponseMeasurementLimits.UpperSegment2StopLimit.ToString
         uiFrequencyResponseMeasurementLimits.upperSegment2LimitUnits = UserInterfaceBase.MeasurementLevelUnits.dB
-        ConvertMt8855ToUiMeasurementFrequency(mt8855FrequencyResponseMeasurementLimits.LowerSegment2StartFrequency, frequencyUnits, uiFrequencyResponseMeasurementLimits.lowerSegment2StartFrequency)
-        ConvertMt8855ToUiMeasurementFrequency(mt8855FrequencyResponseMeasurementLimits.LowerSegment2StopFrequency, frequnits, uiFrequencyResponseMeasurementLimits.lowerSegment2StopFrequency)
-        uiFrequencyResponseMeasurementLimits.lowerSegment2FrequencyUnits = frequnits
-        If (frequencyUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz And frequnits = UserInterfaceBase.MeasurementFrequencyUnits.KiloHertz) Then
-            If frequencyUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz Then
+        ConvertMt8855ToUiMeasurementFrequency(mt8855FrequencyResponseMeasurementLimits.LowerSegment2StartFrequency, startUnits, uiFrequencyResponseMeasurementLimits.lowerSegment2StartFrequency)
+        ConvertMt8855ToUiMeasurementFrequency(mt8855FrequencyResponseMeasurementLimits.LowerSegment2StopFrequency, stopUnits, uiFrequencyResponseMeasurementLimits.lowerSegment2StopFrequency)
+        uiFrequencyResponseMeasurementLimits.lowerSegment2FrequencyUnits = stopUnits
+        If (startUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz And stopUnits = UserInterfaceBase.MeasurementFrequencyUnits.KiloHertz) Then
+            If startUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz Then
                 uiFrequencyResponseMeasurementLimits.lowerSegment2StartFrequency = (mt8855FrequencyResponseMeasurementLimits.LowerSegment2StartFrequency / 1000).ToString
             End If
         End If
@@ -78,22 +77,22 @@ Partial Public Class Convert
 
         ' This is the same pattern as segment 1, applied to the third upper and lower
         ' segments.
-        ConvertMt8855ToUiMeasurementFrequency(mt8855FrequencyResponseMeasurementLimits.UpperSegment3StartFrequency, frequencyUnits, uiFrequencyResponseMeasurementLimits.upperSegment3StartFrequency)
-        ConvertMt8855ToUiMeasurementFrequency(mt8855FrequencyResponseMeasurementLimits.UpperSegment3StopFrequency, frequnits, uiFrequencyResponseMeasurementLimits.upperSegment3StopFrequency)
-        uiFrequencyResponseMeasurementLimits.upperSegment3FrequencyUnits = frequnits
-        If (frequencyUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz And frequnits = UserInterfaceBase.MeasurementFrequencyUnits.KiloHertz) Then
-            If frequencyUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz Then
+        ConvertMt8855ToUiMeasurementFrequency(mt8855FrequencyResponseMeasurementLimits.UpperSegment3StartFrequency, startUnits, uiFrequencyResponseMeasurementLimits.upperSegment3StartFrequency)
+        ConvertMt8855ToUiMeasurementFrequency(mt8855FrequencyResponseMeasurementLimits.UpperSegment3StopFrequency, stopUnits, uiFrequencyResponseMeasurementLimits.upperSegment3StopFrequency)
+        uiFrequencyResponseMeasurementLimits.upperSegment3FrequencyUnits = stopUnits
+        If (startUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz And stopUnits = UserInterfaceBase.MeasurementFrequencyUnits.KiloHertz) Then
+            If startUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz Then
                 uiFrequencyResponseMeasurementLimits.upperSegment3StartFrequency = (mt8855FrequencyResponseMeasurementLimits.UpperSegment3StartFrequency / 1000).ToString
             End If
         End If
         uiFrequencyResponseMeasurementLimits.upperSegment3StartLimit = mt8855FrequencyResponseMeasurementLimits.UpperSegment3StartLimit.ToString
         uiFrequencyResponseMeasurementLimits.upperSegment3StopLimit = mt8855FrequencyResponseMeasurementLimits.UpperSegment3StopLimit.ToString
         uiFrequencyResponseMeasurementLimits.upperSegment3LimitUnits = UserInterfaceBase.MeasurementLevelUnits.dB
-        ConvertMt8855ToUiMeasurementFrequency(mt8855FrequencyResponseMeasurementLimits.LowerSegment3StartFrequency, frequencyUnits, uiFrequencyResponseMeasurementLimits.lowerSegment3StartFrequency)
-        ConvertMt8855ToUiMeasurementFrequency(mt8855FrequencyResponseMeasurementLimits.LowerSegment3StopFrequency, frequnits, uiFrequencyResponseMeasurementLimits.lowerSegment3StopFrequency)
-        uiFrequencyResponseMeasurementLimits.lowerSegment3FrequencyUnits = frequnits
-        If (frequencyUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz And frequnits = UserInterfaceBase.MeasurementFrequencyUnits.KiloHertz) Then
-            If frequencyUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz Then
+        ConvertMt8855ToUiMeasurementFrequency(mt8855FrequencyResponseMeasurementLimits.LowerSegment3StartFrequency, startUnits, uiFrequencyResponseMeasurementLimits.lowerSegment3StartFrequency)
+        ConvertMt8855ToUiMeasurementFrequency(mt8855FrequencyResponseMeasurementLimits.LowerSegment3StopFrequency, stopUnits, uiFrequencyResponseMeasurementLimits.lowerSegment3StopFrequency)
+        uiFrequencyResponseMeasurementLimits.lowerSegment3FrequencyUnits = stopUnits
+        If (startUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz And stopUnits = UserInterfaceBase.MeasurementFrequencyUnits.KiloHertz) Then
+            If startUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz Then
                 uiFrequencyResponseMeasurementLimits.lowerSegment3StartFrequency = (mt8855FrequencyResponseMeasurementLimits.LowerSegment3StartFrequency / 1000).ToString
             End If
         End If

@@ -210,16 +210,16 @@ Public Class BlueAudioFileAccess
                                                                   ByVal leftData As Boolean)
 
 
-        Dim leftFreqResponseResults As New TestSet.MT8855.FrequencyResponseMeasurementResult
+        Dim freqResponseResults As New TestSet.MT8855.FrequencyResponseMeasurementResult
         Dim speakerCalData() As TestSet.MT8855.CalibrationData
         Dim statusCode As TestSet.MT8855.StatusCode
         Dim dlg As SaveFileDialog
 
-        ' Despite its name, this holds both channels. leftData chooses which one is written below.
-        Convert.UiToMt8855FrequencyResponseMeasurementResult(leftFreqResponseResults, Me.mUserInterface.GetFrequencyResponseResults)
+        ' This holds both channels. leftData chooses which one is written below.
+        Convert.UiToMt8855FrequencyResponseMeasurementResult(freqResponseResults, Me.mUserInterface.GetFrequencyResponseResults)
 
         ' True means abort. The check has already shown the reason to the user.
-        e.FileRequestFailed = CheckFrequencyDataInComplete(leftFreqResponseResults, leftData, "Speaker Cal")
+        e.FileRequestFailed = CheckFrequencyDataInComplete(freqResponseResults, leftData, "Speaker Cal")
 
         If e.FileRequestFailed = True Then
             Exit Sub
@@ -236,14 +236,14 @@ Public Class BlueAudioFileAccess
         If dlg.ShowDialog() = DialogResult.OK Then
             ' The file path comes from this dialog, not from e.FilePath. numberOfPoints sets the
             ' entry count.
-            ReDim speakerCalData(leftFreqResponseResults.numberOfPoints - 1)
-            For counter = 0 To leftFreqResponseResults.numberOfPoints - 1
+            ReDim speakerCalData(freqResponseResults.numberOfPoints - 1)
+            For counter = 0 To freqResponseResults.numberOfPoints - 1
                 ' CLng rounds half to even, so 1000.5 becomes 1000 and 1001.5 becomes 1002.
-                speakerCalData(counter).frequency = CLng(leftFreqResponseResults.frequencyPoints(counter))
+                speakerCalData(counter).frequency = CLng(freqResponseResults.frequencyPoints(counter))
                 If leftData = True Then
-                    speakerCalData(counter).response = leftFreqResponseResults.leftChannelResults(counter)
+                    speakerCalData(counter).response = freqResponseResults.leftChannelResults(counter)
                 Else
-                    speakerCalData(counter).response = leftFreqResponseResults.rightChannelResults(counter)
+                    speakerCalData(counter).response = freqResponseResults.rightChannelResults(counter)
                 End If
             Next
 
@@ -377,21 +377,21 @@ Public Class BlueAudioFileAccess
         Me.mUserInterface.DisplayWaitMessage("Loading Golden Trace")
 
         ' The file is opened only after the user confirms a path.
-        Dim gtfile As New System.IO.FileStream(dlg.FileName, IO.FileMode.Open, IO.FileAccess.Read)
+        Dim goldenTraceStream As New System.IO.FileStream(dlg.FileName, IO.FileMode.Open, IO.FileAccess.Read)
         Dim savedGoldenTrace As New MT8855x.TestSet.FileSavedFreqResponse
         Try
-            Dim tmpSer As New System.Xml.Serialization.XmlSerializer(GetType(MT8855x.TestSet.FileSavedFreqResponse))
+            Dim serializer As New System.Xml.Serialization.XmlSerializer(GetType(MT8855x.TestSet.FileSavedFreqResponse))
             Dim readerSettings As New XmlReaderSettings()
             ' A file containing a DTD makes deserialization throw, which is reported as a load
             ' failure. No external resources are resolved.
             readerSettings.DtdProcessing = DtdProcessing.Prohibit
             readerSettings.XmlResolver = Nothing
-            savedGoldenTrace = CType(tmpSer.Deserialize(XmlReader.Create(gtfile, readerSettings)), MT8855x.TestSet.FileSavedFreqResponse)
+            savedGoldenTrace = CType(serializer.Deserialize(XmlReader.Create(goldenTraceStream, readerSettings)), MT8855x.TestSet.FileSavedFreqResponse)
         Catch ex As Exception
             e.FileRequestFailed = True
         Finally
             ' The stream is closed whether or not deserialization succeeded.
-            gtfile.Close()
+            goldenTraceStream.Close()
         End Try
 
         If e.FileRequestFailed = True Then

@@ -61,7 +61,7 @@ Public Class ManualTestBTControlEvents
             If mTestSetContainer.ActiveTestSet.TestSetCompatibility = MT8855.TestSetCompatibilityStatus.Compatible Then
 
 
-                Dim blueToothABB As New SELNOVAN.MT8855x.TestSet.MT8855.BluetoothAddress
+                Dim dutAddress As New SELNOVAN.MT8855x.TestSet.MT8855.BluetoothAddress
                 Dim bluetoothFriendlyName As String
 
                 'Get string and do conversions for BT Address
@@ -71,7 +71,7 @@ Public Class ManualTestBTControlEvents
                     ' "0123456789AB" gives 0x0123, 0x45 and 0x6789AB. A shorter string throws from
                     ' Substring, and non-hex text throws FormatException. Neither is caught here.
                     ' A Nothing address connects with the default-constructed address.
-                    blueToothABB = New SELNOVAN.MT8855x.TestSet.MT8855.BluetoothAddress( _
+                    dutAddress = New SELNOVAN.MT8855x.TestSet.MT8855.BluetoothAddress( _
                                     System.Convert.ToUInt32(e.DutBluetoothInfo.address.Substring(6, 6), 16), _
                                     System.Convert.ToByte(e.DutBluetoothInfo.address.Substring(4, 2), 16), _
                                     System.Convert.ToUInt16(e.DutBluetoothInfo.address.Substring(0, 4), 16))
@@ -80,7 +80,7 @@ Public Class ManualTestBTControlEvents
                 bluetoothFriendlyName = e.DutBluetoothInfo.friendlyName
 
                 'Connect To DUT
-                mTestSetContainer.ActiveTestSet.ConnectToDut(blueToothABB, bluetoothFriendlyName)
+                mTestSetContainer.ActiveTestSet.ConnectToDut(dutAddress, bluetoothFriendlyName)
 
                 'Update BT Config
                 Dim bluetoothConfiguration As New SELNOVAN.MT8855x.TestSet.MT8855.BluetoothConfiguration

@@ -65,15 +65,15 @@ Module Startup
     Private Function GetVersionInfo() As String
 
         Dim VersionInfo As New StringBuilder
-        Dim A As Assembly
-        Dim ANam As AssemblyName
-        Dim ANamS As String
+        Dim loadedAssembly As Assembly
+        Dim assemblyName As AssemblyName
+        Dim assemblyPath As String
 
         VersionInfo.Append("Main Application:" & vbTab)
         Try
-            A = System.Reflection.Assembly.GetEntryAssembly
-            ANam = A.GetName
-            VersionInfo.Append(ANam.Version.ToString)
+            loadedAssembly = System.Reflection.Assembly.GetEntryAssembly
+            assemblyName = loadedAssembly.GetName
+            VersionInfo.Append(assemblyName.Version.ToString)
         Catch ex As Exception
             VersionInfo.Append("Unknown")
         End Try
@@ -81,12 +81,12 @@ Module Startup
         VersionInfo.AppendLine()
         VersionInfo.Append("User Interface:" & vbTab)
         Try
-            ANamS = ".\" & "WindowsUserInterface.dll"
+            assemblyPath = ".\" & "WindowsUserInterface.dll"
             ' ReflectionOnlyLoadFrom reads the version without running the assembly's code. The
             ' ".\" path is relative to the current working directory, not the executable's folder.
-            A = System.Reflection.Assembly.ReflectionOnlyLoadFrom(ANamS)
-            ANam = A.GetName
-            VersionInfo.Append(ANam.Version.ToString)
+            loadedAssembly = System.Reflection.Assembly.ReflectionOnlyLoadFrom(assemblyPath)
+            assemblyName = loadedAssembly.GetName
+            VersionInfo.Append(assemblyName.Version.ToString)
         Catch ex As Exception
             VersionInfo.Append("Unknown")
         End Try
@@ -94,10 +94,10 @@ Module Startup
         VersionInfo.AppendLine()
         VersionInfo.Append("Class Library:" & vbTab)
         Try
-            ANamS = ".\" & "MT8855.dll"
-            A = System.Reflection.Assembly.ReflectionOnlyLoadFrom(ANamS)
-            ANam = A.GetName
-            VersionInfo.Append(ANam.Version.ToString)
+            assemblyPath = ".\" & "MT8855.dll"
+            loadedAssembly = System.Reflection.Assembly.ReflectionOnlyLoadFrom(assemblyPath)
+            assemblyName = loadedAssembly.GetName
+            VersionInfo.Append(assemblyName.Version.ToString)
         Catch ex As Exception
             VersionInfo.Append("Unknown")
         End Try

@@ -278,7 +278,7 @@ Public NotInheritable Class TestSetContainer
         ' closed unit until ReScanUSB calls CheckActiveTestSet.
         AddMissingTestSets(foundTestSets, UseActiveConfig)
 
-        RemoveTestSestsMissing(foundTestSets)
+        RemoveMissingTestSets(foundTestSets)
     End Sub
 
     ''' <summary> Finds all connected Test Sets and populates their serials and models available for connection. 
@@ -402,7 +402,7 @@ Public NotInheritable Class TestSetContainer
     ''' </summary>
     ''' <param name="testsets"> The Test Sets still attached to the USB to compare against </param>
     ''' <returns> The list of removed Test Sets </returns>
-    Private Function RemoveTestSestsMissing(ByVal testsets As List(Of  Rendalor.SELNOVAN.MT8855x.TestSet.MT8855.ModelSerial)) As List(Of  Rendalor.SELNOVAN.MT8855x.TestSet.MT8855)
+    Private Function RemoveMissingTestSets(ByVal testsets As List(Of  Rendalor.SELNOVAN.MT8855x.TestSet.MT8855.ModelSerial)) As List(Of  Rendalor.SELNOVAN.MT8855x.TestSet.MT8855)
         Dim removed As New List(Of  Rendalor.SELNOVAN.MT8855x.TestSet.MT8855)
 
         For Each ts As  Rendalor.SELNOVAN.MT8855x.TestSet.MT8855 In Me.mTestSets

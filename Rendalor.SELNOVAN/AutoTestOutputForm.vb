@@ -79,20 +79,20 @@ Public Class AutoTestOutputForm
                 text = text.Remove(0, i)
 
                 ' Get the enclosed string   
-                Dim pos2 As Integer
-                Dim pos3 As Integer
-                Dim modstr As String
+                Dim openBracket As Integer
+                Dim closeBracket As Integer
+                Dim modifiers As String
 
-                pos2 = text.IndexOf("["c)
-                pos3 = text.IndexOf("]"c)
-                Dim BracketString As String = text.Substring(pos2 + 1, pos3 - (pos2 + 1))
-                modstr = text.Substring(1, pos2 - 1)                 'Take the characters between the "@" and "[".
+                openBracket = text.IndexOf("["c)
+                closeBracket = text.IndexOf("]"c)
+                Dim BracketString As String = text.Substring(openBracket + 1, closeBracket - (openBracket + 1))
+                modifiers = text.Substring(1, openBracket - 1)       'Take the characters between the "@" and "[".
                 ' Modifiers reset for every tag, so formatting never carries over to the next tag.
                 ' If several colour letters are given, the last one wins.
                 aPart.bold = False                                   'Set off bold
                 aPart.colour = Color.Black
                 Dim s As Char
-                For Each s In modstr                                 'Interpret each character as a modifier.
+                For Each s In modifiers                              'Interpret each character as a modifier.
                     Select Case s
                         Case "E"c
                             aPart.bold = True                        'Set on bold
@@ -109,7 +109,7 @@ Public Class AutoTestOutputForm
                 RichTextBoxInfo.Add(aPart)                           'Add structure to list
 
                 ' Remove bolded part.
-                text = text.Remove(0, pos3 + 1)
+                text = text.Remove(0, closeBracket + 1)
 
                 ' Stops when a tag ends the text, so no empty trailing section is added.
                 If text.Length = 0 Then

@@ -427,12 +427,12 @@ Public Class ConversionFunctions
     ''' </summary>
     Public Shared Sub UpdateTextBoxFromTrackBar(ByVal textBox As System.Windows.Forms.TextBox, ByVal trackBar As System.Windows.Forms.TrackBar, ByVal scaleFactor As Integer, ByVal roundingValue As Integer)
 
-        Dim usgFormat As String
+        Dim formatString As String
 
         ' For roundingValue 2 this builds "{0:F2}".
-        usgFormat = "{0:F" & roundingValue.ToString & "}"
+        formatString = "{0:F" & roundingValue.ToString & "}"
 
-        textBox.Text = String.Format(usgFormat, Math.Round(trackBar.Value / scaleFactor, roundingValue))
+        textBox.Text = String.Format(formatString, Math.Round(trackBar.Value / scaleFactor, roundingValue))
 
     End Sub
 
@@ -452,10 +452,10 @@ Public Class ConversionFunctions
         ' An infinite exponent step clears the text box instead of showing a number.
         If Not Single.IsInfinity(expVal) Then
 
-            Dim usgFormat As String
-            usgFormat = "{0:F" & roundingValue.ToString & "}"
+            Dim formatString As String
+            formatString = "{0:F" & roundingValue.ToString & "}"
 
-            textBox.Text = String.Format(usgFormat, Math.Round(Math.Pow(10, expMin + expVal) / scaleFactor, roundingValue))
+            textBox.Text = String.Format(formatString, Math.Round(Math.Pow(10, expMin + expVal) / scaleFactor, roundingValue))
 
         Else
 

@@ -1420,10 +1420,10 @@ Public Class GraphicalMeasurementResultForm
     End Sub
 
     Public Sub UpdateThdPlusNvsFrequencyMeasurementResults(ByVal thdPlusNvsFrequencyMeasurementResult As ThdPlusNvsFrequencyMeasurementResult)
-        ' Static locals in an instance method are kept per form between calls. sUBound is the
+        ' Static locals in an instance method are kept per form between calls. sMaxPointCount is the
         ' highest point count seen since the arrays were sized, and it sets how many points are
         ' plotted.
-        Static sUBound As Integer
+        Static sMaxPointCount As Integer
         mThdPlusNvsFrequencyMeasurementResultData.stereo = thdPlusNvsFrequencyMeasurementResult.stereo
 
         If thdPlusNvsFrequencyMeasurementResult.avgSize > 0 Then
@@ -1440,9 +1440,9 @@ Public Class GraphicalMeasurementResultForm
             ReDim mThdPlusNvsFrequencyMeasurementResultData.leftChannelResults(thdPlusNvsFrequencyMeasurementResult.totalNumberOfSteps)
             ReDim mThdPlusNvsFrequencyMeasurementResultData.rightChannelResults(thdPlusNvsFrequencyMeasurementResult.totalNumberOfSteps)
             ReDim mThdPlusNvsFrequencyMeasurementResultData.frequencyValues(thdPlusNvsFrequencyMeasurementResult.totalNumberOfSteps)
-            sUBound = thdPlusNvsFrequencyMeasurementResult.NumberOfPoints
-        ElseIf thdPlusNvsFrequencyMeasurementResult.NumberOfPoints > sUBound Then
-            sUBound = thdPlusNvsFrequencyMeasurementResult.NumberOfPoints
+            sMaxPointCount = thdPlusNvsFrequencyMeasurementResult.NumberOfPoints
+        ElseIf thdPlusNvsFrequencyMeasurementResult.NumberOfPoints > sMaxPointCount Then
+            sMaxPointCount = thdPlusNvsFrequencyMeasurementResult.NumberOfPoints
         End If
         For i As Integer = 0 To thdPlusNvsFrequencyMeasurementResult.NumberOfPoints - 1
             mThdPlusNvsFrequencyMeasurementResultData.leftChannelResults(i) = thdPlusNvsFrequencyMeasurementResult.leftChannelResults(i)
@@ -1459,11 +1459,11 @@ Public Class GraphicalMeasurementResultForm
 
         mGraph.DataSeries.Clear()
 
-        ' This plots sUBound points, so on a repeated sweep the entries beyond the newest point
+        ' This plots sMaxPointCount points, so on a repeated sweep the entries beyond the newest point
         ' still show the previous pass.
-        mLeftChannelDataSeries = New Graphs.Series(mLeftChannelDataSeriesColour, sUBound - 1, mLeftChannelDataSeriesName)
+        mLeftChannelDataSeries = New Graphs.Series(mLeftChannelDataSeriesColour, sMaxPointCount - 1, mLeftChannelDataSeriesName)
 
-        For i As Integer = 0 To sUBound - 1
+        For i As Integer = 0 To sMaxPointCount - 1
             mLeftChannelDataSeries.Points(i).X = mThdPlusNvsFrequencyMeasurementResultData.frequencyValues(i) / mFrequencyHzTokHzDivisor
             mLeftChannelDataSeries.Points(i).Y = mThdPlusNvsFrequencyMeasurementResultData.leftChannelResults(i)
         Next i
@@ -1472,9 +1472,9 @@ Public Class GraphicalMeasurementResultForm
         mGraph.DataSeries.Add(mLeftChannelDataSeries)
 
         If thdPlusNvsFrequencyMeasurementResult.stereo = True Then
-            mRightChannelDataSeries = New Graphs.Series(mRightChannelDataSeriesColour, sUBound - 1, mRightChannelDataSeriesName)
+            mRightChannelDataSeries = New Graphs.Series(mRightChannelDataSeriesColour, sMaxPointCount - 1, mRightChannelDataSeriesName)
 
-            For i As Integer = 0 To sUBound - 1
+            For i As Integer = 0 To sMaxPointCount - 1
                 mRightChannelDataSeries.Points(i).X = mThdPlusNvsFrequencyMeasurementResultData.frequencyValues(i) / mFrequencyHzTokHzDivisor
                 mRightChannelDataSeries.Points(i).Y = mThdPlusNvsFrequencyMeasurementResultData.rightChannelResults(i)
             Next i
@@ -1502,7 +1502,7 @@ Public Class GraphicalMeasurementResultForm
     Public Sub UpdateThdPlusNvsLevelMeasurementResults(ByVal thdPlusNvsLevelMeasurementResult As ThdPlusNvsLevelMeasurementResult)
         ' As in the frequency method, this static is kept per form and holds the highest point
         ' count since the arrays were sized.
-        Static sUBound As Integer
+        Static sMaxPointCount As Integer
 
         mThdPlusNvsLevelMeasurementResultData.stereo = thdPlusNvsLevelMeasurementResult.stereo
 
@@ -1524,9 +1524,9 @@ Public Class GraphicalMeasurementResultForm
             ReDim mThdPlusNvsLevelMeasurementResultData.leftChannelResults(thdPlusNvsLevelMeasurementResult.totalNumberOfSteps)
             ReDim mThdPlusNvsLevelMeasurementResultData.rightChannelResults(thdPlusNvsLevelMeasurementResult.totalNumberOfSteps)
             ReDim mThdPlusNvsLevelMeasurementResultData.levelValues(thdPlusNvsLevelMeasurementResult.totalNumberOfSteps)
-            sUBound = thdPlusNvsLevelMeasurementResult.NumberOfPoints
-        ElseIf thdPlusNvsLevelMeasurementResult.NumberOfPoints > sUBound Then
-            sUBound = thdPlusNvsLevelMeasurementResult.NumberOfPoints
+            sMaxPointCount = thdPlusNvsLevelMeasurementResult.NumberOfPoints
+        ElseIf thdPlusNvsLevelMeasurementResult.NumberOfPoints > sMaxPointCount Then
+            sMaxPointCount = thdPlusNvsLevelMeasurementResult.NumberOfPoints
         End If
 
         For i As Integer = 0 To thdPlusNvsLevelMeasurementResult.NumberOfPoints - 1
@@ -1543,9 +1543,9 @@ Public Class GraphicalMeasurementResultForm
 
         mGraph.DataSeries.Clear()
 
-        mLeftChannelDataSeries = New Graphs.Series(mLeftChannelDataSeriesColour, sUBound - 1, mLeftChannelDataSeriesName)
+        mLeftChannelDataSeries = New Graphs.Series(mLeftChannelDataSeriesColour, sMaxPointCount - 1, mLeftChannelDataSeriesName)
 
-        For i As Integer = 0 To sUBound - 1
+        For i As Integer = 0 To sMaxPointCount - 1
             mLeftChannelDataSeries.Points(i).X = mThdPlusNvsLevelMeasurementResultData.levelValues(i)
             mLeftChannelDataSeries.Points(i).Y = mThdPlusNvsLevelMeasurementResultData.leftChannelResults(i)
         Next i
@@ -1553,9 +1553,9 @@ Public Class GraphicalMeasurementResultForm
         mLeftChannelDataSeries.DisplayDetails = True
         mGraph.DataSeries.Add(mLeftChannelDataSeries)
         If thdPlusNvsLevelMeasurementResult.stereo = True Then
-            mRightChannelDataSeries = New Graphs.Series(mRightChannelDataSeriesColour, sUBound - 1, mRightChannelDataSeriesName)
+            mRightChannelDataSeries = New Graphs.Series(mRightChannelDataSeriesColour, sMaxPointCount - 1, mRightChannelDataSeriesName)
 
-            For i As Integer = 0 To sUBound - 1
+            For i As Integer = 0 To sMaxPointCount - 1
                 mRightChannelDataSeries.Points(i).X = mThdPlusNvsLevelMeasurementResultData.levelValues(i)
                 mRightChannelDataSeries.Points(i).Y = mThdPlusNvsLevelMeasurementResultData.rightChannelResults(i)
             Next i

@@ -902,7 +902,7 @@ Partial Class MainForm
     ' used to change the wait title quickly once the thread is complete
     ' declare wait form and options
     Dim waitFormInst As WaitForm = New WaitForm()
-    Dim formTimer2 As Stopwatch
+    Dim shownTimer As Stopwatch
     Dim closeform As Boolean = False
     Dim counter As Integer
     waitFormInst.UseWaitCursor = True
@@ -914,7 +914,7 @@ Partial Class MainForm
     waitFormInst.Show()
 
     ' Timing starts after the form is shown, so the 2-second minimum counts from first display.
-    formTimer2 = Stopwatch.StartNew()
+    shownTimer = Stopwatch.StartNew()
     Do
 
       'to keep the form from hanging
@@ -935,7 +935,7 @@ Partial Class MainForm
       Threading.Thread.Sleep(200)
       ' The form stays up at least 2 seconds, even if mWaitOver is already True on entry. The loop
       ' ends only after mWaitOver is set elsewhere, because nothing in this method sets it.
-      If mWaitOver = True And formTimer2.Elapsed.Seconds >= 2 Then
+      If mWaitOver = True And shownTimer.Elapsed.Seconds >= 2 Then
         closeform = True
       End If
 

@@ -270,8 +270,8 @@ Partial Public Class MeasurementConfigurationForm
         ' same units. The set is chosen once, when the table is built; a later change to
         ' stimulusIsBluetooth does not alter these combos until the table is created again. dBr is
         ' offered in either case.
-        Dim levelUnits As New TableCell(New ComboBox, mMeasurementConfiguration.thdPlusNvsLevelMeasurementConfiguration.startLevelUnits, unitsOptions)
-        Dim levelUnits1 As New TableCell(New ComboBox, mMeasurementConfiguration.thdPlusNvsLevelMeasurementConfiguration.stopLevelUnits, unitsOptions)
+        Dim startLevelUnits As New TableCell(New ComboBox, mMeasurementConfiguration.thdPlusNvsLevelMeasurementConfiguration.startLevelUnits, unitsOptions)
+        Dim stopLevelUnits As New TableCell(New ComboBox, mMeasurementConfiguration.thdPlusNvsLevelMeasurementConfiguration.stopLevelUnits, unitsOptions)
         Dim settingsDefinition As TableRow
         Dim settingsTable As SettingsTable
 
@@ -293,13 +293,13 @@ Partial Public Class MeasurementConfigurationForm
         settingsDefinition.Add(New TableCell(New Label, mThdPlusNvsLevelMeasurementStartLevelSettingDescriptionText))
         settingsDefinition.Add(Nothing)  ' Note that this field has no enable checkbox.
         settingsDefinition.Add(New TableCell(New TextBox, mMeasurementConfiguration.thdPlusNvsLevelMeasurementConfiguration.startLevel))
-        settingsDefinition.Add(levelUnits)
+        settingsDefinition.Add(startLevelUnits)
         settingsTable.AddRow(settingsDefinition)
         settingsDefinition = New TableRow(20)
         settingsDefinition.Add(New TableCell(New Label, mThdPlusNvsLevelMeasurementStopLevelSettingDescriptionText))
         settingsDefinition.Add(Nothing)  ' Note that this field has no enable checkbox.
         settingsDefinition.Add(New TableCell(New TextBox, mMeasurementConfiguration.thdPlusNvsLevelMeasurementConfiguration.stopLevel))
-        settingsDefinition.Add(levelUnits1)
+        settingsDefinition.Add(stopLevelUnits)
         settingsTable.AddRow(settingsDefinition)
 
         settingsDefinition = New TableRow(21)

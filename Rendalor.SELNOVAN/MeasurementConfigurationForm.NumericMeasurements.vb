@@ -518,23 +518,23 @@ Partial Class MeasurementConfigurationForm
     Private Function CreateStereoSepLimits() As SettingsTable
 
         ' Measurement limits table
-        Dim stautereoSepLimitTable As SettingsTable
-        Dim stautereoSepLimits As TableRow
+        Dim stereoSepLimitTable As SettingsTable
+        Dim stereoSepLimits As TableRow
 
-        stautereoSepLimitTable = New SettingsTable("Limit Parameters", mMeasurementLimitLowerValueColumnDefaultText, mMeasurementLimitUpperValueColumnDefaultText, "Units")
+        stereoSepLimitTable = New SettingsTable("Limit Parameters", mMeasurementLimitLowerValueColumnDefaultText, mMeasurementLimitUpperValueColumnDefaultText, "Units")
 
-        stautereoSepLimitTable.ForeColor = Drawing.Color.Black
+        stereoSepLimitTable.ForeColor = Drawing.Color.Black
 
 
-        stautereoSepLimits = New TableRow(11)
-        stautereoSepLimits.Add(New TableCell(New Label, mMeasurementLowerLimitDescriptionText))
+        stereoSepLimits = New TableRow(11)
+        stereoSepLimits.Add(New TableCell(New Label, mMeasurementLowerLimitDescriptionText))
         ' Placed in the second cell, under the lower-limit column.
-        stautereoSepLimits.Add(New TableCell(New TextBox, mMeasurementConfiguration.stereoSeparationMeasurementLimits.lowerLimit))
-        stautereoSepLimits.Add(Nothing)
-        stautereoSepLimits.Add(New TableCell(New Label, "dB"))
-        stautereoSepLimitTable.AddRow(stautereoSepLimits)
+        stereoSepLimits.Add(New TableCell(New TextBox, mMeasurementConfiguration.stereoSeparationMeasurementLimits.lowerLimit))
+        stereoSepLimits.Add(Nothing)
+        stereoSepLimits.Add(New TableCell(New Label, "dB"))
+        stereoSepLimitTable.AddRow(stereoSepLimits)
 
-        Return stautereoSepLimitTable
+        Return stereoSepLimitTable
 
     End Function
 #End Region

@@ -39,7 +39,7 @@ Public Class TestSetConfigurationForm
     Private Const mBluetoothDigitalOutputPeakLevelTrackBarMaximumValue As Integer = 0
     Private Const mBluetoothDigitalOutputPeakLevelTrackBarMinimumValue As Integer = -40
     Private Const mBluetoothDigitalOutputPeakLevelTrackBarTickFrequency As Integer = 1
-    Private ConstmBluetoothDigitalOutputPeakLevelTextBoxRoundingValue As Integer = 2
+    Private Const mBluetoothDigitalOutputPeakLevelTextBoxRoundingValue As Integer = 2
     Private Const mBluetoothDigitalOutputPeakLevelTrackBarScaleFactor As Integer = 1
 
     'Manual input range options text
@@ -700,7 +700,7 @@ Public Class TestSetConfigurationForm
 
     Private Sub BluetoothDigitalOutputPeakLevelTrackBar_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BluetoothDigitalOutputPeakLevelTrackBar.Scroll
         'Set the Bluetooth Digital Output Peak Level text box based on the trackbar value
-        UpdateTextBoxFromTrackBar(BluetoothDigitalPeakLevelTextBox, BluetoothDigitalOutputPeakLevelTrackBar, mBluetoothDigitalOutputPeakLevelTrackBarScaleFactor, ConstmBluetoothDigitalOutputPeakLevelTextBoxRoundingValue)
+        UpdateTextBoxFromTrackBar(BluetoothDigitalPeakLevelTextBox, BluetoothDigitalOutputPeakLevelTrackBar, mBluetoothDigitalOutputPeakLevelTrackBarScaleFactor, mBluetoothDigitalOutputPeakLevelTextBoxRoundingValue)
     End Sub
 
     Private Sub LineOutputRadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LineOutputRadioButton.CheckedChanged
@@ -985,18 +985,18 @@ Public Class TestSetConfigurationForm
     ''' not fit show the placeholder.
     ''' </summary>
     Private Sub UpdatePeakVoltageLabel(ByVal rmsVoltage As String, ByVal pkVoltageLabel As Label)
-        Dim pkVoltage As Double
+        Dim rmsValue As Double
         Dim formatString As String
         Dim textLength As Integer
         Dim labelString As String
 
 
         'Convert the text from the rms voltage text box into a double value
-        pkVoltage = ConvertStringToDouble(rmsVoltage)
+        rmsValue = ConvertStringToDouble(rmsVoltage)
 
 
         'Show a placeholder value if the rms voltage text box text cannot be converted into a double value
-        If Double.IsNaN(pkVoltage) Then
+        If Double.IsNaN(rmsValue) Then
             ' NaN is the result for text that ConvertStringToDouble cannot convert.
             pkVoltageLabel.Text = "(-.--- V Peak)"
 
@@ -1006,17 +1006,17 @@ Public Class TestSetConfigurationForm
             ' The placeholder is 14 characters long, so an F3 result must fit in 14 characters.
             textLength = "(-.--- V Peak)".Length
 
-            ' pkVoltage still holds the RMS value at this point. Below 0.01 V an extra decimal
+            ' This test is on the RMS value, not the peak. Below 0.01 V an extra decimal
             ' place is shown and one more character is allowed. For example, 0.005 gives "(0.0071
             ' V Peak)", which is 15 characters.
-            If pkVoltage < 0.01 Then
+            If rmsValue < 0.01 Then
                 'Set a four decimal places format and a text length of 15
                 formatString = "{0:F4}"
                 textLength += 1
             End If
 
             'Set the peak voltage label text
-            labelString = "(" + String.Format(formatString, pkVoltage * Math.Sqrt(2)) + " V Peak)"
+            labelString = "(" + String.Format(formatString, rmsValue * Math.Sqrt(2)) + " V Peak)"
 
             'Check if the text length is greater that the length expected
             If labelString.Length > textLength Then
@@ -1236,13 +1236,13 @@ Public Class TestSetConfigurationForm
     ''' </summary>
     Private Function ValidateConfigFailed() As Boolean
         Dim testSetConfiguration As TestSetConfiguration
-        Dim evenArgs As TestSetConfigurationUpdatedEventArgs
+        Dim eventArgs As TestSetConfigurationUpdatedEventArgs
 
         testSetConfiguration = ReadDialog()
-        evenArgs = New TestSetConfigurationUpdatedEventArgs(testSetConfiguration, True)
-        OnTestSetConfigurationUpdated(evenArgs)
+        eventArgs = New TestSetConfigurationUpdatedEventArgs(testSetConfiguration, True)
+        OnTestSetConfigurationUpdated(eventArgs)
 
-        If evenArgs.ValidationFailed Then
+        If eventArgs.ValidationFailed Then
             Return True
         End If
 

@@ -61,10 +61,7 @@ Public Class UserInterface
         ' The DatabaseStatus event is wired to a handler whose name ends in EventHandlerMethod
         ' rather than EventHandlingMethod. Renaming either one means updating this line.
         AddHandler mMainForm.DatabaseStatus, AddressOf DatabaseStatusRequestedEventHandlerMethod
-        ' DatabaseFileLoadRequested is handled by DatabaseConfigurationUpdatedEventHandlingMethod,
-        ' which raises OnDatabaseFileLoadRequested. The handler's name does not match the event it
-        ' serves.
-        AddHandler mMainForm.DatabaseFileLoadRequested, AddressOf DatabaseConfigurationUpdatedEventHandlingMethod
+        AddHandler mMainForm.DatabaseFileLoadRequested, AddressOf DatabaseFileLoadRequestedEventHandlingMethod
         AddHandler mMainForm.DatabaseFileNameRequested, AddressOf DatabaseFileNameRequestEventHandlingMethod
         ' DisplayFirmwareLoaderEventHandlingMethod takes no parameters. Visual Basic's relaxed
         ' delegate conversion lets it handle an event of any signature, and the event's arguments
@@ -347,9 +344,7 @@ Public Class UserInterface
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub DatabaseConfigurationUpdatedEventHandlingMethod(ByVal sender As Object, ByVal e As FileAccessRequestedEventArgs)
-        ' Although the handler is named for a configuration update, it raises the database file
-        ' load request. The forwarding target is what matters to listeners.
+    Private Sub DatabaseFileLoadRequestedEventHandlingMethod(ByVal sender As Object, ByVal e As FileAccessRequestedEventArgs)
         OnDatabaseFileLoadRequested(e)
     End Sub
 

@@ -1,6 +1,6 @@
 Public Class WaitForm
 
-    Private Sub frmWait_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub WaitForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Every close request, including Close() from code, is cancelled, so this form can only be
         ' hidden; only Windows shutdown/logoff and application exit are let through.
         If e.CloseReason <> System.Windows.Forms.CloseReason.WindowsShutDown AndAlso _

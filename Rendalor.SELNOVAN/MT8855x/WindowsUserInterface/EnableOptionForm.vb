@@ -64,8 +64,8 @@ Public Class EnableOptionForm
 
         optionCount = 0
         ReDim options(0 To mEnabledOptions.Count - 1)
-        For Each option_Renamed As UShort In mEnabledOptions
-            options(optionCount) = String.Format("{0}" & vbTab & "{1}", option_Renamed, TestSetOptions.GetDescription(option_Renamed))
+        For Each optionNumber As UShort In mEnabledOptions
+            options(optionCount) = String.Format("{0}" & vbTab & "{1}", optionNumber, TestSetOptions.GetDescription(optionNumber))
             optionCount = optionCount + 1
         Next
 

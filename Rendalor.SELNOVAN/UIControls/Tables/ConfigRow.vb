@@ -13,7 +13,7 @@ Public Class ConfigRow
     Private mNameText As String
     Private mChecked As Boolean
     Private mSettingsId As MT8855.MeasurementValidationSettingsId
-    Private mTooTipText As String
+    Private mToolTipText As String
 
     Public Sub New(ByVal buttonName As String, ByVal text As String, ByVal checkedState As Boolean, ByVal enabled As Boolean, ByVal settingsId As MT8855.MeasurementValidationSettingsId, ByVal toolTipText As String)
 
@@ -22,7 +22,7 @@ Public Class ConfigRow
         mNameText = text
         mChecked = checkedState
         mSettingsId = settingsId
-        mTooTipText = toolTipText
+        mToolTipText = toolTipText
 
         ' A Nothing button name hides the button, and the table then gives the row no hover
         ' highlighting or click selection.
@@ -118,10 +118,10 @@ Public Class ConfigRow
     '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
     Public Property ToolTipText() As String
         Get
-            Return mTooTipText
+            Return mToolTipText
         End Get
         Set(ByVal value As String)
-            mTooTipText = value
+            mToolTipText = value
         End Set
     End Property
 End Class

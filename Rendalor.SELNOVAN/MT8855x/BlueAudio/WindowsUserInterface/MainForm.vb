@@ -11,7 +11,7 @@ Partial Public Class MainForm
     Public Sub UpdateMeasurementControlForm(ByVal measurementMode As MeasurementMode, _
                                             ByVal executionState As TestSequenceExecutionState, _
                                             Optional ByVal UIDisabled As Boolean = False)
-        Dim measurementInProgress As Boolean
+        Dim runControlsFree As Boolean
         ' The dialog is reconfigured only when the mode differs from the stored one. An unchanged
         ' mode refreshes just the file menu.
         If measurementMode <> mMeasurementMode Then
@@ -71,9 +71,9 @@ Partial Public Class MainForm
             ' to start); Active and every other state leave it False.
             Select Case executionState
                 Case TestSequenceExecutionState.Idle
-                    measurementInProgress = True
+                    runControlsFree = True
                 Case TestSequenceExecutionState.Active
-                    measurementInProgress = False
+                    runControlsFree = False
             End Select
             If mMeasurementControlForm.PassThroughEnabled = True Then
                 RunOnceToolStripButton.Visible = False
@@ -86,9 +86,9 @@ Partial Public Class MainForm
                     StopToolStripButton.Enabled = False
                     CalibrateToolStripButton.Enabled = False
                 Else
-                    RunContinuousToolStripButton.Enabled = measurementInProgress
-                    CalibrateToolStripButton.Enabled = measurementInProgress
-                    StopToolStripButton.Enabled = Not (measurementInProgress)
+                    RunContinuousToolStripButton.Enabled = runControlsFree
+                    CalibrateToolStripButton.Enabled = runControlsFree
+                    StopToolStripButton.Enabled = Not (runControlsFree)
                 End If
             Else
                 RunOnceToolStripButton.Visible = True
@@ -98,21 +98,21 @@ Partial Public Class MainForm
                 If mMeasurementMode = MeasurementMode.Script Then
                     RunContinuousToolStripButton.Enabled = False
                 Else
-                    RunContinuousToolStripButton.Enabled = measurementInProgress
+                    RunContinuousToolStripButton.Enabled = runControlsFree
                 End If
-                RunOnceToolStripButton.Enabled = measurementInProgress
-                StopToolStripButton.Enabled = Not (measurementInProgress)
+                RunOnceToolStripButton.Enabled = runControlsFree
+                StopToolStripButton.Enabled = Not (runControlsFree)
             End If
 
             ' Enable/disable the menu save commands based on the execution state
-            mFrequencyResponseMeasurementResultForm.MenuSaveEnable(measurementInProgress)
-            mFFTMeasurementResultForm.MenuSaveEnable(measurementInProgress)
-            mThdPlusNvsFrequencyMeasurementResultForm.MenuSaveEnable(measurementInProgress)
-            mThdPlusNvsLevelMeasurementResultForm.MenuSaveEnable(measurementInProgress)
+            mFrequencyResponseMeasurementResultForm.MenuSaveEnable(runControlsFree)
+            mFFTMeasurementResultForm.MenuSaveEnable(runControlsFree)
+            mThdPlusNvsFrequencyMeasurementResultForm.MenuSaveEnable(runControlsFree)
+            mThdPlusNvsLevelMeasurementResultForm.MenuSaveEnable(runControlsFree)
 
-            MT8855AFirmwareUpdateToolStripMenuItem.Enabled = measurementInProgress
-            MT8855ALcdSettingsToolStripMenuItem.Enabled = measurementInProgress
-            DisplayDatabaseQueryToolStripMenuItem.Enabled = measurementInProgress
+            MT8855AFirmwareUpdateToolStripMenuItem.Enabled = runControlsFree
+            MT8855ALcdSettingsToolStripMenuItem.Enabled = runControlsFree
+            DisplayDatabaseQueryToolStripMenuItem.Enabled = runControlsFree
         End If
         ' The execution state is forwarded after this form's own controls are set, together with
         ' UIDisabled.

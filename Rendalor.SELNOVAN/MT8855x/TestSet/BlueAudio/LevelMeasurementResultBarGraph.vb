@@ -239,7 +239,7 @@ Namespace MT8855x.TestSet.BlueAudio
             ''' zero is drawn as a flat line. Blank bars are light grey whatever the status. Any
             ''' status not listed below draws nothing.
             ''' </summary>
-            Private Sub DrawBar(g As Graphics, blank As Boolean, barXValue As Integer, barWidth As Integer, barLabelXOffset As Integer, barlabel As String, tickLabelAlighment As StringFormat, barValue As Integer, limitCheckStatus As MT8855.MeasurementResultLimitCheckStatus)
+            Private Sub DrawBar(g As Graphics, blank As Boolean, barXValue As Integer, barWidth As Integer, barLabelXOffset As Integer, barlabel As String, tickLabelAlignment As StringFormat, barValue As Integer, limitCheckStatus As MT8855.MeasurementResultLimitCheckStatus)
 
                 Dim bar As Rectangle
                 Dim barYvalue As Integer
@@ -310,7 +310,7 @@ Namespace MT8855x.TestSet.BlueAudio
 
                 ' Right-channel bars pass an empty label, so each frequency is labelled once.
                 If barlabel <> "" Then
-                    g.DrawString(barlabel, Me.mXAxis.tickLabelFont, Brushes.Black, barXValue + barLabelXOffset, Me.mXaxisY1 + 5, tickLabelAlighment)
+                    g.DrawString(barlabel, Me.mXAxis.tickLabelFont, Brushes.Black, barXValue + barLabelXOffset, Me.mXaxisY1 + 5, tickLabelAlignment)
                 End If
 
             End Sub
@@ -465,7 +465,7 @@ Namespace MT8855x.TestSet.BlueAudio
                 Dim referenceLabel As String
                 Dim labelSpacing As Integer
                 Dim scaleFactor As Single
-                Dim tickLabelAlighment = New StringFormat()
+                Dim tickLabelAlignment = New StringFormat()
 
                 barSpacing = (mXaxisX2 - mXaxisX1) / 100 * mResultBarSpacing
                 labelSpacing = (mXaxisX2 - mXaxisX1) / 100 * mChannelBarSpacing
@@ -477,9 +477,9 @@ Namespace MT8855x.TestSet.BlueAudio
                 barWidthGap = CInt(barWidth / 2)
                 Me.mReferenceFrequencyID = False
 
-                tickLabelAlighment.Alignment = StringAlignment.Center
+                tickLabelAlignment.Alignment = StringAlignment.Center
 
-                tickLabelAlighment.LineAlignment = (StringAlignment.Near)
+                tickLabelAlignment.LineAlignment = (StringAlignment.Near)
 
                 ' Pixels per dB above the 0 dBr row, using mYaxisRefLine from the last DrawYAxis.
                 scaleFactor = (mYaxisY2 - mYaxisRefLine) / (Me.mYAxis.max - Me.mYAxis.midRef)
@@ -511,7 +511,7 @@ Namespace MT8855x.TestSet.BlueAudio
                         DrawBar(g, blank, barX, barWidth, barWidthGap,
                                 ConversionFunctions.ConvertMeasurementFrequencyNumericToString(MeasurementResult.resultFrequency, MeasurementResult.resultFrequencyUnits) + " " +
                                 ConversionFunctions.ConvertFrequencyUnitsToText(MeasurementResult.resultFrequencyUnits),
-                                tickLabelAlighment,
+                                tickLabelAlignment,
                                 CalculateScaledValueFromText(MeasurementResult.leftChannelResult, scaleFactor),
                                 MeasurementResult.leftChannelLimitCheckStatus)
 
@@ -520,7 +520,7 @@ Namespace MT8855x.TestSet.BlueAudio
                             ' The slot advance below starts from the right bar, so a stereo slot
                             ' takes two bars plus labelSpacing.
                             barX += (barWidth + labelSpacing)
-                            DrawBar(g, blank, barX, barWidth, barWidthGap, "", tickLabelAlighment, CalculateScaledValueFromText(MeasurementResult.rightChannelResult, scaleFactor), MeasurementResult.rightChannelLimitCheckStatus)
+                            DrawBar(g, blank, barX, barWidth, barWidthGap, "", tickLabelAlignment, CalculateScaledValueFromText(MeasurementResult.rightChannelResult, scaleFactor), MeasurementResult.rightChannelLimitCheckStatus)
 
                         End If
 
@@ -587,7 +587,7 @@ Namespace MT8855x.TestSet.BlueAudio
                 Dim precision As Integer
                 Dim noDecimals As Boolean
                 Dim TickNum As String
-                Dim yAxisLabalAlignment As StringFormat
+                Dim yAxisLabelAlignment As StringFormat
                 Dim yTick As Single
 
                 g.DrawLine(Pens.Black, Me.mYaxisX1, Me.mYaxisY1, Me.mYaxisX2, Me.mYaxisY2)
@@ -597,10 +597,10 @@ Namespace MT8855x.TestSet.BlueAudio
                 gridSpacing = (Me.mYaxisY2 - Me.mYaxisY1) / (Me.mYAxis.max - Me.mYAxis.min) * Me.mYAxis.tick
                 yValue = Me.mYAxis.min
                 y = Me.mYaxisY2
-                yAxisLabalAlignment = New StringFormat()
+                yAxisLabelAlignment = New StringFormat()
 
-                yAxisLabalAlignment.Alignment = StringAlignment.Far
-                yAxisLabalAlignment.LineAlignment = StringAlignment.Center
+                yAxisLabelAlignment.Alignment = StringAlignment.Far
+                yAxisLabelAlignment.LineAlignment = StringAlignment.Center
                 yFormat = "{0:N1}"
                 noDecimals = False
 
@@ -625,11 +625,11 @@ Namespace MT8855x.TestSet.BlueAudio
 
                     If (noDecimals) Then
 
-                        g.DrawString(String.Format(yFormat, yValue), Me.mYAxis.tickLabelFont, Brushes.Black, Me.mYaxisX1 - 5, y, yAxisLabalAlignment)
+                        g.DrawString(String.Format(yFormat, yValue), Me.mYAxis.tickLabelFont, Brushes.Black, Me.mYaxisX1 - 5, y, yAxisLabelAlignment)
 
                     Else
 
-                        g.DrawString(CStr(yValue), Me.mYAxis.tickLabelFont, Brushes.Black, Me.mYaxisX1 - 5, y, yAxisLabalAlignment)
+                        g.DrawString(CStr(yValue), Me.mYAxis.tickLabelFont, Brushes.Black, Me.mYaxisX1 - 5, y, yAxisLabelAlignment)
 
                     End If
 
