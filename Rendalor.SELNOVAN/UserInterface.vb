@@ -586,7 +586,7 @@ Public Class UserInterface
     End Sub
 
     ''' <summary>
-    ''' Handler for user interface LCD Kontrast commands.
+    ''' Handler for user interface LCD Contrast commands.
     ''' </summary>
     ''' <remarks>External methods that have registered for this event should ensure that in their event 
     ''' handler method that they only reference information that is contained within the event parameters and

@@ -563,7 +563,7 @@ Namespace AutoTest
             mTestReport.StartTime = System.DateTime.Now
             mTestReport.reportStartTime = mTestReport.StartTime.ToLongTimeString
 
-            'Set testset bittboard address
+            'Set test set Bluetooth address
             mTestReport.testSetInformation.bluetoothAddress = mExecutingMT8855.BTAddress
             mTestReport.testSetInformation.firmwareVersion = mExecutingMT8855.SystemVersion
             mTestReport.testSetInformation.serialNumber = mExecutingMT8855.Serial
