@@ -393,11 +393,9 @@ Public Class BlueAudioStatus
             Return New TestSetVersionInfo(False, String.Empty, String.Empty, String.Empty, String.Empty, String.Empty, String.Empty)
         End If
 
-        Dim tsvi As New TestSetVersionInfo(True, mTestSetContainer.ActiveTestSet.Model, mTestSetContainer.ActiveTestSet.Serial,
+        Return New TestSetVersionInfo(True, mTestSetContainer.ActiveTestSet.Model, mTestSetContainer.ActiveTestSet.Serial,
             mTestSetContainer.ActiveTestSet.SystemVersion, mTestSetContainer.ActiveTestSet.ArmVersion,
             mTestSetContainer.ActiveTestSet.BTVersion, mTestSetContainer.ActiveTestSet.BTAddress)
-
-        Return tsvi
     End Function
 
     ''' <summary>

@@ -30,11 +30,9 @@ Public Class DatabaseAccessLayer
         Public Idx As Integer
 
         Public Function CompareTo(ByVal other As ReportHeader) As Integer Implements System.IComparable(Of ReportHeader).CompareTo
-            Dim retValue As Integer = 0
             ' The arguments are reversed (other against Me), so Sort puts the newest StartDate
             ' first.
-            retValue = other.StartDate.CompareTo(Me.StartDate)
-            Return retValue
+            Return other.StartDate.CompareTo(Me.StartDate)
         End Function
     End Class
 

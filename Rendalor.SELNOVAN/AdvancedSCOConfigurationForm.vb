@@ -28,7 +28,7 @@ Public Class AdvancedSCOConfigurationForm
         DutEncoding = System.Text.Encoding.GetEncoding(1252)
 
         UnicodeBytes = System.Text.Encoding.Convert(DutEncoding, System.Text.Encoding.Unicode, NonUnicodeBytes)
-        uLawRadioButton.Text = DirectCast(System.Text.Encoding.Unicode.GetString(UnicodeBytes), System.String) + "-Law"
+        uLawRadioButton.Text = System.Text.Encoding.Unicode.GetString(UnicodeBytes) + "-Law"
         'End of Win7 COm
     End Sub
 

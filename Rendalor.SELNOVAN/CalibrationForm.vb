@@ -515,9 +515,9 @@ Public Class CalibrationForm
                         frequencyValue = CType(calEventArgs.CalibrationData(dataIndex).frequency, Single) / CalibrationForm.mkHztoHzScaleFactor
 
                         If CType(calEventArgs.CalibrationData(dataIndex).frequency, Single) < 1000 Then
-                            Me.CalibrationDataGridView.Rows.Add(CType(calEventArgs.CalibrationData(dataIndex).frequency, String).Trim, CalibrationForm.mDataGridViewHzUnitText, CType(calEventArgs.CalibrationData(dataIndex).response, String).Trim)
+                            Me.CalibrationDataGridView.Rows.Add(calEventArgs.CalibrationData(dataIndex).frequency.Trim, CalibrationForm.mDataGridViewHzUnitText, calEventArgs.CalibrationData(dataIndex).response.Trim)
                         Else
-                            Me.CalibrationDataGridView.Rows.Add(CType(frequencyValue, String).Trim, CalibrationForm.mDataGridViewkHzUnitText, CType(calEventArgs.CalibrationData(dataIndex).response, String).Trim)
+                            Me.CalibrationDataGridView.Rows.Add(CType(frequencyValue, String).Trim, CalibrationForm.mDataGridViewkHzUnitText, calEventArgs.CalibrationData(dataIndex).response.Trim)
                         End If
 
                     Next

@@ -751,9 +751,7 @@ Public Class ConversionFunctions
         ' Failure gives NaN, so callers must test the result with Double.IsNaN, because NaN never
         ' compares equal to itself.
         Try
-            Dim tmpDouble As Double
-            tmpDouble = CDbl(valueString)
-            Return tmpDouble
+            Return CDbl(valueString)
 
         Catch ex As Exception
             Return Double.NaN

@@ -657,7 +657,7 @@ Public Class PesqCalibrationForm
                 ' A negative level difference means too quiet, and zero or above means too loud.
                 ' For example, -3.50 gives the "too quiet" hint and 0.00 gives the "too loud"
                 ' hint.
-                Dim tooQuiet As Boolean = CBool((levelDifference < 0))
+                Dim tooQuiet As Boolean = levelDifference < 0
 
                 If tooQuiet = True Then
                     message.AppendLine("The received signal is too quiet.")

@@ -1286,8 +1286,7 @@ Namespace UIControls.Tables
                 ' Items without a display name are plain strings. Only text found among the
                 ' display names is cast back to NamedEnum.
                 If mEnumDictionary.ContainsValue(ComboBox.Text) Then
-                    Dim selectedEnum As NamedEnum = DirectCast(ComboBox.SelectedItem, NamedEnum)
-                    Return selectedEnum.e
+                    Return DirectCast(ComboBox.SelectedItem, NamedEnum).e
                 Else
                     Return [Enum].Parse(mUnitsEnum.GetType(), ComboBox.Text)
                 End If
