@@ -26,7 +26,7 @@ Partial Public Class Convert
         ' becomes "0.5", so both read in kHz.
         If (startUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz And stopUnits = UserInterfaceBase.MeasurementFrequencyUnits.KiloHertz) Then
             If startUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz Then
-                uiFrequencyResponseMeasurementLimits.upperSegment1StartFrequency = (mt8855FrequencyResponseMeasurementLimits.UpperSegment1StartFrequency / 1000).ToString
+                uiFrequencyResponseMeasurementLimits.upperSegment1StartFrequency = (mt8855FrequencyResponseMeasurementLimits.UpperSegment1StartFrequency / mkHztoHzScaleFactor).ToString
             End If
         End If
         uiFrequencyResponseMeasurementLimits.upperSegment1StartLimit = mt8855FrequencyResponseMeasurementLimits.UpperSegment1StartLimit.ToString
@@ -41,7 +41,7 @@ Partial Public Class Convert
         uiFrequencyResponseMeasurementLimits.lowerSegment1FrequencyUnits = stopUnits
         If (startUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz And stopUnits = UserInterfaceBase.MeasurementFrequencyUnits.KiloHertz) Then
             If startUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz Then
-                uiFrequencyResponseMeasurementLimits.lowerSegment1StartFrequency = (mt8855FrequencyResponseMeasurementLimits.LowerSegment1StartFrequency / 1000).ToString
+                uiFrequencyResponseMeasurementLimits.lowerSegment1StartFrequency = (mt8855FrequencyResponseMeasurementLimits.LowerSegment1StartFrequency / mkHztoHzScaleFactor).ToString
             End If
         End If
         uiFrequencyResponseMeasurementLimits.lowerSegment1StartLimit = mt8855FrequencyResponseMeasurementLimits.LowerSegment1StartLimit.ToString
@@ -56,7 +56,7 @@ Partial Public Class Convert
         uiFrequencyResponseMeasurementLimits.upperSegment2FrequencyUnits = stopUnits
         If (startUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz And stopUnits = UserInterfaceBase.MeasurementFrequencyUnits.KiloHertz) Then
             If startUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz Then
-                uiFrequencyResponseMeasurementLimits.upperSegment2StartFrequency = (mt8855FrequencyResponseMeasurementLimits.UpperSegment2StartFrequency / 1000).ToString
+                uiFrequencyResponseMeasurementLimits.upperSegment2StartFrequency = (mt8855FrequencyResponseMeasurementLimits.UpperSegment2StartFrequency / mkHztoHzScaleFactor).ToString
             End If
         End If
         uiFrequencyResponseMeasurementLimits.upperSegment2StartLimit = mt8855FrequencyResponseMeasurementLimits.UpperSegment2StartLimit.ToString
@@ -67,7 +67,7 @@ Partial Public Class Convert
         uiFrequencyResponseMeasurementLimits.lowerSegment2FrequencyUnits = stopUnits
         If (startUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz And stopUnits = UserInterfaceBase.MeasurementFrequencyUnits.KiloHertz) Then
             If startUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz Then
-                uiFrequencyResponseMeasurementLimits.lowerSegment2StartFrequency = (mt8855FrequencyResponseMeasurementLimits.LowerSegment2StartFrequency / 1000).ToString
+                uiFrequencyResponseMeasurementLimits.lowerSegment2StartFrequency = (mt8855FrequencyResponseMeasurementLimits.LowerSegment2StartFrequency / mkHztoHzScaleFactor).ToString
             End If
         End If
         uiFrequencyResponseMeasurementLimits.lowerSegment2StartLimit = mt8855FrequencyResponseMeasurementLimits.LowerSegment2StartLimit.ToString
@@ -82,7 +82,7 @@ Partial Public Class Convert
         uiFrequencyResponseMeasurementLimits.upperSegment3FrequencyUnits = stopUnits
         If (startUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz And stopUnits = UserInterfaceBase.MeasurementFrequencyUnits.KiloHertz) Then
             If startUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz Then
-                uiFrequencyResponseMeasurementLimits.upperSegment3StartFrequency = (mt8855FrequencyResponseMeasurementLimits.UpperSegment3StartFrequency / 1000).ToString
+                uiFrequencyResponseMeasurementLimits.upperSegment3StartFrequency = (mt8855FrequencyResponseMeasurementLimits.UpperSegment3StartFrequency / mkHztoHzScaleFactor).ToString
             End If
         End If
         uiFrequencyResponseMeasurementLimits.upperSegment3StartLimit = mt8855FrequencyResponseMeasurementLimits.UpperSegment3StartLimit.ToString
@@ -93,7 +93,7 @@ Partial Public Class Convert
         uiFrequencyResponseMeasurementLimits.lowerSegment3FrequencyUnits = stopUnits
         If (startUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz And stopUnits = UserInterfaceBase.MeasurementFrequencyUnits.KiloHertz) Then
             If startUnits = UserInterfaceBase.MeasurementFrequencyUnits.Hertz Then
-                uiFrequencyResponseMeasurementLimits.lowerSegment3StartFrequency = (mt8855FrequencyResponseMeasurementLimits.LowerSegment3StartFrequency / 1000).ToString
+                uiFrequencyResponseMeasurementLimits.lowerSegment3StartFrequency = (mt8855FrequencyResponseMeasurementLimits.LowerSegment3StartFrequency / mkHztoHzScaleFactor).ToString
             End If
         End If
         uiFrequencyResponseMeasurementLimits.lowerSegment3StartLimit = mt8855FrequencyResponseMeasurementLimits.LowerSegment3StartLimit.ToString

@@ -305,11 +305,11 @@ Public Class CalibrationForm
             ' The unit text must match the combo column items exactly. The Designer fills that
             ' column from these same constants.
             If CalibrationDataGridView.Rows(e.RowIndex1).Cells(1).Value.ToString = Me.mDataGridViewkHzUnitText Then
-                numericValue1 *= 1000
+                numericValue1 *= CalibrationForm.mkHztoHzScaleFactor
             End If
 
             If CalibrationDataGridView.Rows(e.RowIndex2).Cells(1).Value.ToString = Me.mDataGridViewkHzUnitText Then
-                numericValue2 *= 1000
+                numericValue2 *= CalibrationForm.mkHztoHzScaleFactor
             End If
 
             ' Compare the numerical values and assign the sort result to the resulting SortCompareEventArgs.
@@ -514,7 +514,7 @@ Public Class CalibrationForm
                         ' "2.5" kHz, while 250 Hz stays "250" Hz.
                         frequencyValue = CType(calEventArgs.CalibrationData(dataIndex).frequency, Single) / CalibrationForm.mkHztoHzScaleFactor
 
-                        If CType(calEventArgs.CalibrationData(dataIndex).frequency, Single) < 1000 Then
+                        If CType(calEventArgs.CalibrationData(dataIndex).frequency, Single) < CalibrationForm.mkHztoHzScaleFactor Then
                             Me.CalibrationDataGridView.Rows.Add(calEventArgs.CalibrationData(dataIndex).frequency.Trim, CalibrationForm.mDataGridViewHzUnitText, calEventArgs.CalibrationData(dataIndex).response.Trim)
                         Else
                             Me.CalibrationDataGridView.Rows.Add(CType(frequencyValue, String).Trim, CalibrationForm.mDataGridViewkHzUnitText, calEventArgs.CalibrationData(dataIndex).response.Trim)

@@ -585,7 +585,7 @@ Public Class ConversionFunctions
             If (measurementFrequencyUnits = BlueAudio.UserInterfaceBase.MeasurementFrequencyUnits.kHz) Then
 
                 Dim tmpSingle As Single = CType(measurementFrequency, Single)
-                tmpSingle = CSng(tmpSingle * 1000)
+                tmpSingle = CSng(tmpSingle * mkHztoHzScaleFactor)
                 ' CUShort rounds any fraction left after scaling to the nearest whole Hz.
                 Return CUShort(tmpSingle)
 
@@ -633,7 +633,7 @@ Public Class ConversionFunctions
                 If measurementFrequencyUnits = MeasurementFrequencyUnits.Hz Then
 
                     'Convert the frequency in Hz to kHz
-                    convertedValue = CDbl(measurementFrequency) / 1000
+                    convertedValue = CDbl(measurementFrequency) / mkHztoHzScaleFactor
 
                 Else
 
@@ -650,7 +650,7 @@ Public Class ConversionFunctions
                 If measurementFrequencyUnits = MeasurementFrequencyUnits.kHz Then
 
                     'Convert the frequency in kHz to Hz
-                    convertedValue *= 1000
+                    convertedValue *= mkHztoHzScaleFactor
 
                 End If
 
@@ -681,11 +681,11 @@ Public Class ConversionFunctions
         ' uiMeasurementFrequencyUnits.
         Try
 
-            If measurementFrequency >= 1000 Then
+            If measurementFrequency >= mkHztoHzScaleFactor Then
 
                 ' Dividing UInt16 with / gives a Double, so the fraction is kept: 1234 gives
                 ' "1.234".
-                Return (measurementFrequency / 1000).ToString
+                Return (measurementFrequency / mkHztoHzScaleFactor).ToString
 
             Else
 
@@ -719,9 +719,9 @@ Public Class ConversionFunctions
         ' result is False only after the failure message.
         Try
 
-            If frequencyNumeric >= 1000 Then
+            If frequencyNumeric >= mkHztoHzScaleFactor Then
 
-                frequencyString = (frequencyNumeric / 1000).ToString
+                frequencyString = (frequencyNumeric / mkHztoHzScaleFactor).ToString
                 unitsString = ConversionFunctions.kHzUnitText
 
             Else

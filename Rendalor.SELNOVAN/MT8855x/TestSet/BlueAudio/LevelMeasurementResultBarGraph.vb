@@ -472,7 +472,7 @@ Namespace MT8855x.TestSet.BlueAudio
                 ' The axis is split into five bar slots and six gaps, and more than five entries
                 ' draw past the axis end. For a 745 pixel axis: spacing 37, width (745 - 222) / 5
                 ' = 104.6, stored as 105.
-                barWidth = CInt((mXaxisX2 - mXaxisX1 - 6 * barSpacing) / 5)
+                barWidth = CInt((mXaxisX2 - mXaxisX1 - 6 * barSpacing) / mMaxResultBars)
                 ' Mono labels are centred on the bar.
                 barWidthGap = CInt(barWidth / 2)
                 Me.mReferenceFrequencyID = False
