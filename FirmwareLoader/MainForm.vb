@@ -352,10 +352,7 @@ Public Class MainForm
             Dim text As String = ""
             Dim info As String = ""
             If infoBySerial.ContainsKey(serial) Then info = infoBySerial(serial)
-            Dim upd As FlashUpdateEventArgs
-            SyncLock UpdateInfo
-                upd = UpdateInfo.Item(serial)
-            End SyncLock
+            Dim upd As FlashUpdateEventArgs = UpdateInfo.Item(serial)
 
             'Status
             Select Case upd.Type
@@ -422,9 +419,7 @@ Public Class MainForm
         If Me.InvokeRequired Then
             Me.Invoke(New Action(Of MT8855, FlashUpdateEventArgs)(AddressOf progUpdate), sender, e)
         ElseIf ((CInt(e.Progress) Mod 2) = 0) Or ((CInt(e.Progress) Mod 5) = 0) Then
-            SyncLock UpdateInfo
-                UpdateInfo(e.TestSetSerial) = e
-            End SyncLock
+            UpdateInfo(e.TestSetSerial) = e
             updateGUI(e.TestSetSerial)
             ' Pumps pending messages after each accepted progress update.
             Application.DoEvents()
