@@ -159,9 +159,10 @@ Partial Public Class Convert
         Try
             mt8855ThdPlusNvsFrequencyMeasurementConfiguration.NumberOfFrequencySteps = CUShort(uiThdPlusNvsFrequencyMeasurementConfiguration.numberOfFrequencySteps)
         Catch ex As Exception
-            ' A steps count CUShort rejects is sent as &HFFFF, the largest UShort, and no
-            ' invalidList entry is added for it.
+            ' A steps count CUShort rejects is reported in invalidList and the conversion fails.
             mt8855ThdPlusNvsFrequencyMeasurementConfiguration.NumberOfFrequencySteps = &HFFFF
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.ThdPlusNvsFrequencyMeasurementConfigurationNumberOfFrequencySteps, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            conversionStatus = ConversionStatus.Failed
         End Try
 
         mt8855ThdPlusNvsFrequencyMeasurementConfiguration.resultUnits = uiThdPlusNvsFrequencyMeasurementConfiguration.resultUnits
@@ -170,9 +171,11 @@ Partial Public Class Convert
         Try
             mt8855ThdPlusNvsFrequencyMeasurementConfiguration.averagingNumber = CByte(uiThdPlusNvsFrequencyMeasurementConfiguration.averagingNumber)
         Catch ex As Exception
-            ' An averaging count CByte rejects is sent as &HFF, the largest Byte, and no
-            ' invalidList entry is added for it.
+            ' An averaging count CByte rejects is reported in invalidList and the conversion
+            ' fails.
             mt8855ThdPlusNvsFrequencyMeasurementConfiguration.averagingNumber = &HFF
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.ThdPlusNvsFrequencyMeasurementConfigurationAveragingNumber, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            conversionStatus = ConversionStatus.Failed
         End Try
 
         ' Copying stimulusIsBluetooth is required for the read-back direction. There it
@@ -250,9 +253,10 @@ Partial Public Class Convert
         Try
             mt8855ThdPlusNvsLevelMeasurementConfiguration.NumberOfLevelSteps = CUShort(uiThdPlusNvsLevelMeasurementConfiguration.numberOfLevelSteps)
         Catch ex As Exception
-            ' A steps count CUShort rejects is sent as &HFFFF, the largest UShort, and no
-            ' invalidList entry is added for it.
+            ' A steps count CUShort rejects is reported in invalidList and the conversion fails.
             mt8855ThdPlusNvsLevelMeasurementConfiguration.NumberOfLevelSteps = &HFFFF
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.ThdPlusNvsLevelMeasurementConfigurationNumberOfLevelSteps, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            conversionStatus = ConversionStatus.Failed
         End Try
 
         mt8855ThdPlusNvsLevelMeasurementConfiguration.resultUnits = uiThdPlusNvsLevelMeasurementConfiguration.resultUnits
@@ -262,9 +266,11 @@ Partial Public Class Convert
         Try
             mt8855ThdPlusNvsLevelMeasurementConfiguration.averagingNumber = CByte(uiThdPlusNvsLevelMeasurementConfiguration.averagingNumber)
         Catch ex As Exception
-            ' An averaging count CByte rejects is sent as &HFF, the largest Byte, and no
-            ' invalidList entry is added for it.
+            ' An averaging count CByte rejects is reported in invalidList and the conversion
+            ' fails.
             mt8855ThdPlusNvsLevelMeasurementConfiguration.averagingNumber = &HFF
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.ThdPlusNvsLevelMeasurementConfigurationAveragingNumber, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            conversionStatus = ConversionStatus.Failed
         End Try
         ' Copying stimulusIsBluetooth is required for the read-back direction. There it
         ' decides whether the stored levels are shown in dBm or dBV.

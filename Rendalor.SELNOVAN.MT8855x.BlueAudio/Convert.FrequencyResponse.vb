@@ -99,8 +99,10 @@ Partial Public Class Convert
             mt8855FrequencyResponseMeasurementConfiguration.averagingNumber = CByte(uiFrequencyResponseMeasurementConfiguration.averagingNumber)
         Catch ex As Exception
             ' CByte accepts only 0 to 255. "300", "-1" or an empty string throws, and the count
-            ' becomes Byte.MaxValue, 255, again without an entry in invalidList.
+            ' is reported in invalidList.
             mt8855FrequencyResponseMeasurementConfiguration.averagingNumber = Byte.MaxValue
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.FrequencyResponseMeasurementConfigurationAveragingNumber, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            returnValue = ConversionStatus.Failed
         End Try
         mt8855FrequencyResponseMeasurementConfiguration.limitCheckingEnabled = uiFrequencyResponseMeasurementConfiguration.limitCheckingEnabled
 
@@ -151,8 +153,8 @@ Partial Public Class Convert
 
     ''' <summary>
     ''' Converts the three upper and three lower limit segments. The start and stop frequencies of a
-    ''' segment share one units field. Frequency failures are collected in invalidList like the
-    ''' configuration fields, while the limit values are parsed outside that collection.
+    ''' segment share one units field. Frequency and limit failures are collected in invalidList
+    ''' like the configuration fields.
     ''' </summary>
     Private Shared Function ConvertUiToMt8855FrequencyResponseMeasurementLimits(ByVal uiFrequencyResponseMeasurementLimits As UserInterfaceBase.FrequencyResponseMeasurementLimits, ByRef mt8855FrequencyResponseMeasurementLimits As MT8855.FrequencyResponseMeasurementLimits, ByRef invalidList As List(Of MT8855.InvalidSettingInfo)) As ConversionStatus
         Dim returnValue As ConversionStatus = ConversionStatus.Success
@@ -166,11 +168,16 @@ Partial Public Class Convert
             invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.FrequencyResponseMeasurementLimitsUpperSegment1StopFrequency, MT8855.SettingsStatusCode.ParameterValueOutOfRange, Nothing, Nothing))
             returnValue = ConversionStatus.Failed
         End If
-        ' Single.Parse uses the current culture and throws on empty, Nothing or non-numeric text.
-        ' The exception is not caught here, so it leaves the method with the later segments
-        ' unconverted and nothing added to invalidList for that limit.
-        mt8855FrequencyResponseMeasurementLimits.UpperSegment1StartLimit = Single.Parse(uiFrequencyResponseMeasurementLimits.upperSegment1StartLimit)
-        mt8855FrequencyResponseMeasurementLimits.UpperSegment1StopLimit = Single.Parse(uiFrequencyResponseMeasurementLimits.upperSegment1StopLimit)
+        ' Single.TryParse uses the current culture. Empty, Nothing or non-numeric text is reported
+        ' in invalidList, and the later segments are still converted.
+        If Not Single.TryParse(uiFrequencyResponseMeasurementLimits.upperSegment1StartLimit, mt8855FrequencyResponseMeasurementLimits.UpperSegment1StartLimit) Then
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.FrequencyResponseMeasurementLimitsUpperSegment1StartLimit, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            returnValue = ConversionStatus.Failed
+        End If
+        If Not Single.TryParse(uiFrequencyResponseMeasurementLimits.upperSegment1StopLimit, mt8855FrequencyResponseMeasurementLimits.UpperSegment1StopLimit) Then
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.FrequencyResponseMeasurementLimitsUpperSegment1StopLimit, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            returnValue = ConversionStatus.Failed
+        End If
 
         ' lowerSegment1 frequency and limits
         If ConvertUiToMt8855MeasurementFrequency(uiFrequencyResponseMeasurementLimits.lowerSegment1StartFrequency, uiFrequencyResponseMeasurementLimits.lowerSegment1FrequencyUnits, mt8855FrequencyResponseMeasurementLimits.LowerSegment1StartFrequency) = ConversionStatus.Failed Then
@@ -181,8 +188,14 @@ Partial Public Class Convert
             invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.FrequencyResponseMeasurementLimitsLowerSegment1StopFrequency, MT8855.SettingsStatusCode.ParameterValueOutOfRange, Nothing, Nothing))
             returnValue = ConversionStatus.Failed
         End If
-        mt8855FrequencyResponseMeasurementLimits.LowerSegment1StartLimit = Single.Parse(uiFrequencyResponseMeasurementLimits.lowerSegment1StartLimit)
-        mt8855FrequencyResponseMeasurementLimits.LowerSegment1StopLimit = Single.Parse(uiFrequencyResponseMeasurementLimits.lowerSegment1StopLimit)
+        If Not Single.TryParse(uiFrequencyResponseMeasurementLimits.lowerSegment1StartLimit, mt8855FrequencyResponseMeasurementLimits.LowerSegment1StartLimit) Then
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.FrequencyResponseMeasurementLimitsLowerSegment1StartLimit, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            returnValue = ConversionStatus.Failed
+        End If
+        If Not Single.TryParse(uiFrequencyResponseMeasurementLimits.lowerSegment1StopLimit, mt8855FrequencyResponseMeasurementLimits.LowerSegment1StopLimit) Then
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.FrequencyResponseMeasurementLimitsLowerSegment1StopLimit, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            returnValue = ConversionStatus.Failed
+        End If
 
         ' upperSegment2 frequency and limits
         If ConvertUiToMt8855MeasurementFrequency(uiFrequencyResponseMeasurementLimits.upperSegment2StartFrequency, uiFrequencyResponseMeasurementLimits.upperSegment2FrequencyUnits, mt8855FrequencyResponseMeasurementLimits.UpperSegment2StartFrequency) = ConversionStatus.Failed Then
@@ -193,8 +206,14 @@ Partial Public Class Convert
             invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.FrequencyResponseMeasurementLimitsUpperSegment2StopFrequency, MT8855.SettingsStatusCode.ParameterValueOutOfRange, Nothing, Nothing))
             returnValue = ConversionStatus.Failed
         End If
-        mt8855FrequencyResponseMeasurementLimits.UpperSegment2StartLimit = Single.Parse(uiFrequencyResponseMeasurementLimits.upperSegment2StartLimit)
-        mt8855FrequencyResponseMeasurementLimits.UpperSegment2StopLimit = Single.Parse(uiFrequencyResponseMeasurementLimits.upperSegment2StopLimit)
+        If Not Single.TryParse(uiFrequencyResponseMeasurementLimits.upperSegment2StartLimit, mt8855FrequencyResponseMeasurementLimits.UpperSegment2StartLimit) Then
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.FrequencyResponseMeasurementLimitsUpperSegment2StartLimit, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            returnValue = ConversionStatus.Failed
+        End If
+        If Not Single.TryParse(uiFrequencyResponseMeasurementLimits.upperSegment2StopLimit, mt8855FrequencyResponseMeasurementLimits.UpperSegment2StopLimit) Then
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.FrequencyResponseMeasurementLimitsUpperSegment2StopLimit, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            returnValue = ConversionStatus.Failed
+        End If
 
         ' lowerSegment2 frequency and limits
         If ConvertUiToMt8855MeasurementFrequency(uiFrequencyResponseMeasurementLimits.lowerSegment2StartFrequency, uiFrequencyResponseMeasurementLimits.lowerSegment2FrequencyUnits, mt8855FrequencyResponseMeasurementLimits.LowerSegment2StartFrequency) = ConversionStatus.Failed Then
@@ -205,8 +224,14 @@ Partial Public Class Convert
             invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.FrequencyResponseMeasurementLimitsLowerSegment2StopFrequency, MT8855.SettingsStatusCode.ParameterValueOutOfRange, Nothing, Nothing))
             returnValue = ConversionStatus.Failed
         End If
-        mt8855FrequencyResponseMeasurementLimits.LowerSegment2StartLimit = Single.Parse(uiFrequencyResponseMeasurementLimits.lowerSegment2StartLimit)
-        mt8855FrequencyResponseMeasurementLimits.LowerSegment2StopLimit = Single.Parse(uiFrequencyResponseMeasurementLimits.lowerSegment2StopLimit)
+        If Not Single.TryParse(uiFrequencyResponseMeasurementLimits.lowerSegment2StartLimit, mt8855FrequencyResponseMeasurementLimits.LowerSegment2StartLimit) Then
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.FrequencyResponseMeasurementLimitsLowerSegment2StartLimit, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            returnValue = ConversionStatus.Failed
+        End If
+        If Not Single.TryParse(uiFrequencyResponseMeasurementLimits.lowerSegment2StopLimit, mt8855FrequencyResponseMeasurementLimits.LowerSegment2StopLimit) Then
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.FrequencyResponseMeasurementLimitsLowerSegment2StopLimit, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            returnValue = ConversionStatus.Failed
+        End If
 
         ' upperSegment3 frequency and limits
         If ConvertUiToMt8855MeasurementFrequency(uiFrequencyResponseMeasurementLimits.upperSegment3StartFrequency, uiFrequencyResponseMeasurementLimits.upperSegment3FrequencyUnits, mt8855FrequencyResponseMeasurementLimits.UpperSegment3StartFrequency) = ConversionStatus.Failed Then
@@ -217,8 +242,14 @@ Partial Public Class Convert
             invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.FrequencyResponseMeasurementLimitsUpperSegment3StopFrequency, MT8855.SettingsStatusCode.ParameterValueOutOfRange, Nothing, Nothing))
             returnValue = ConversionStatus.Failed
         End If
-        mt8855FrequencyResponseMeasurementLimits.UpperSegment3StartLimit = Single.Parse(uiFrequencyResponseMeasurementLimits.upperSegment3StartLimit)
-        mt8855FrequencyResponseMeasurementLimits.UpperSegment3StopLimit = Single.Parse(uiFrequencyResponseMeasurementLimits.upperSegment3StopLimit)
+        If Not Single.TryParse(uiFrequencyResponseMeasurementLimits.upperSegment3StartLimit, mt8855FrequencyResponseMeasurementLimits.UpperSegment3StartLimit) Then
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.FrequencyResponseMeasurementLimitsUpperSegment3StartLimit, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            returnValue = ConversionStatus.Failed
+        End If
+        If Not Single.TryParse(uiFrequencyResponseMeasurementLimits.upperSegment3StopLimit, mt8855FrequencyResponseMeasurementLimits.UpperSegment3StopLimit) Then
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.FrequencyResponseMeasurementLimitsUpperSegment3StopLimit, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            returnValue = ConversionStatus.Failed
+        End If
 
         ' lowerSegment3 frequency and limits
         If ConvertUiToMt8855MeasurementFrequency(uiFrequencyResponseMeasurementLimits.lowerSegment3StartFrequency, uiFrequencyResponseMeasurementLimits.lowerSegment3FrequencyUnits, mt8855FrequencyResponseMeasurementLimits.LowerSegment3StartFrequency) = ConversionStatus.Failed Then
@@ -229,8 +260,14 @@ Partial Public Class Convert
             invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.FrequencyResponseMeasurementLimitsLowerSegment3StopFrequency, MT8855.SettingsStatusCode.ParameterValueOutOfRange, Nothing, Nothing))
             returnValue = ConversionStatus.Failed
         End If
-        mt8855FrequencyResponseMeasurementLimits.LowerSegment3StartLimit = Single.Parse(uiFrequencyResponseMeasurementLimits.lowerSegment3StartLimit)
-        mt8855FrequencyResponseMeasurementLimits.LowerSegment3StopLimit = Single.Parse(uiFrequencyResponseMeasurementLimits.lowerSegment3StopLimit)
+        If Not Single.TryParse(uiFrequencyResponseMeasurementLimits.lowerSegment3StartLimit, mt8855FrequencyResponseMeasurementLimits.LowerSegment3StartLimit) Then
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.FrequencyResponseMeasurementLimitsLowerSegment3StartLimit, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            returnValue = ConversionStatus.Failed
+        End If
+        If Not Single.TryParse(uiFrequencyResponseMeasurementLimits.lowerSegment3StopLimit, mt8855FrequencyResponseMeasurementLimits.LowerSegment3StopLimit) Then
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.FrequencyResponseMeasurementLimitsLowerSegment3StopLimit, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            returnValue = ConversionStatus.Failed
+        End If
 
         Return returnValue
     End Function

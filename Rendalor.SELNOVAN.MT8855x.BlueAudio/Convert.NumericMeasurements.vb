@@ -6,10 +6,10 @@ Partial Public Class Convert
 
     ''' <summary>
     ''' UI-to-instrument converters read each text field with CType, which parses with the
-    ''' current culture. Text that cannot be read falls back to the type's maximum value. The
-    ''' status stays Success in that case and nothing is added to invalidList, so the status
-    ''' alone does not show that a fallback was used. The instrument-side argument is ByRef so
-    ''' the caller receives the writes whether the type is a structure or a class.
+    ''' current culture. Text that cannot be read falls back to the type's maximum value, is
+    ''' added to invalidList under its own SettingsId and makes the status Failed. The
+    ''' instrument-side argument is ByRef so the caller receives the writes whether the type is
+    ''' a structure or a class.
     ''' </summary>
     Private Shared Function ConvertUiToMt8855ThdMeasurementLimits( ByVal uiThdMeasurementLimits As _
         UserInterfaceBase.ThdMeasurementLimits, ByRef mt8855ThdMeasurementLimits As  _
@@ -26,7 +26,8 @@ Partial Public Class Convert
         Catch ex As Exception
             ' Single.MaxValue is the value an unreadable upper limit becomes.
             mt8855ThdMeasurementLimits.upperLimit = Single.MaxValue
-            result = ConversionStatus.Success
+            invalidList.Add(New InvalidSettingInfo(SettingsId.ThdMeasurementLimitsUpperLimit, SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            result = ConversionStatus.Failed
         End Try
 
         Return result
@@ -84,7 +85,8 @@ Partial Public Class Convert
         Catch ex As Exception
             ' 255 is the top of the Byte range.
             mt8855ThdPlusNMeasurementConfiguration.averagingNumber = 255
-            result = ConversionStatus.Success
+            invalidList.Add(New InvalidSettingInfo(SettingsId.ThdPlusNMeasurementConfigurationAveragingNumber, SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            result = ConversionStatus.Failed
         End Try
         mt8855ThdPlusNMeasurementConfiguration.limitCheckingEnabled = _
             uiThdPlusNMeasurementConfiguration.limitCheckingEnabled
@@ -134,7 +136,8 @@ Partial Public Class Convert
                 uiThdPlusNMeasurementLimits.upperLimit, Single)
         Catch ex As Exception
             mt8855ThdPlusNMeasurementLimits.upperLimit = Single.MaxValue
-            result = ConversionStatus.Success
+            invalidList.Add(New InvalidSettingInfo(SettingsId.ThdPlusNMeasurementLimitsUpperLimit, SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            result = ConversionStatus.Failed
         End Try
 
         Return result
@@ -181,7 +184,8 @@ Partial Public Class Convert
                 uiSinadMeasurementConfiguration.averagingNumber, Byte)
         Catch ex As Exception
             mt8855SinadMeasurementConfiguration.averagingNumber = 255
-            result = ConversionStatus.Success
+            invalidList.Add(New InvalidSettingInfo(SettingsId.SinadMeasurementConfigurationAveragingNumber, SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            result = ConversionStatus.Failed
         End Try
         mt8855SinadMeasurementConfiguration.limitCheckingEnabled = _
             uiSinadMeasurementConfiguration.limitCheckingEnabled
@@ -222,7 +226,8 @@ Partial Public Class Convert
             mt8855SinadMeasurementLimits.lowerLimit = CType(uiSinadMeasurementLimits.lowerLimit, Single)
         Catch ex As Exception
             mt8855SinadMeasurementLimits.lowerLimit = Single.MaxValue
-            result = ConversionStatus.Success
+            invalidList.Add(New InvalidSettingInfo(SettingsId.SinadMeasurementLimitsLowerLimit, SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            result = ConversionStatus.Failed
         End Try
 
         Return result
@@ -265,7 +270,8 @@ Partial Public Class Convert
                 uiStereoSeparationMeasurementConfiguration.averagingNumber, Byte)
         Catch ex As Exception
             mt8855StereoSeparationMeasurementConfiguration.averagingNumber = 255
-            result = ConversionStatus.Success
+            invalidList.Add(New InvalidSettingInfo(SettingsId.StereoSeparationMeasurementConfigurationAveragingNumber, SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            result = ConversionStatus.Failed
         End Try
         mt8855StereoSeparationMeasurementConfiguration.limitCheckingEnabled = _
             uiStereoSeparationMeasurementConfiguration.limitCheckingEnabled
@@ -310,7 +316,8 @@ Partial Public Class Convert
                 uiStereoSeparationMeasurementLimits.lowerLimit, Single)
         Catch ex As Exception
             mt8855StereoSeparationMeasurementLimits.lowerLimit = Single.MaxValue
-            result = ConversionStatus.Success
+            invalidList.Add(New InvalidSettingInfo(SettingsId.StereoSeparationMeasurementLimitsLowerLimit, SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            result = ConversionStatus.Failed
         End Try
 
         Return result
@@ -350,7 +357,8 @@ Partial Public Class Convert
                 uiStereoPhaseMeasurementConfiguration.averagingNumber, Byte)
         Catch ex As Exception
             mt8855StereoPhaseMeasurementConfiguration.averagingNumber = 255
-            result = ConversionStatus.Success
+            invalidList.Add(New InvalidSettingInfo(SettingsId.StereoPhaseMeasurementConfigurationAveragingNumber, SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            result = ConversionStatus.Failed
         End Try
         mt8855StereoPhaseMeasurementConfiguration.limitCheckingEnabled = _
             uiStereoPhaseMeasurementConfiguration.limitCheckingEnabled
@@ -395,7 +403,8 @@ Partial Public Class Convert
         Catch ex As Exception
             ' Integer.MaxValue is the fallback here, matching the Integer type of this limit.
             mt8855StereoPhaseMeasurementLimits.limit = Integer.MaxValue
-            result = ConversionStatus.Success
+            invalidList.Add(New InvalidSettingInfo(SettingsId.StereoPhaseMeasurementLimitsLimit, SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            result = ConversionStatus.Failed
         End Try
 
         Return result
@@ -437,7 +446,8 @@ Partial Public Class Convert
                 delayTime, Single)
         Catch ex As Exception
             mt8855PesqMeasurementConfiguration.delayTime = Single.MaxValue
-            result = ConversionStatus.Success
+            invalidList.Add(New InvalidSettingInfo(SettingsId.PesqMeasurementConfigurationDelayTime, SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            result = ConversionStatus.Failed
         End Try
         ' A failed delayTime does not stop averagingEnabled and the fields after it from being
         ' copied.
@@ -449,7 +459,8 @@ Partial Public Class Convert
                 uiPesqMeasurementConfiguration.averagingNumber, Byte)
         Catch ex As Exception
             mt8855PesqMeasurementConfiguration.averagingNumber = 255
-            result = ConversionStatus.Success
+            invalidList.Add(New InvalidSettingInfo(SettingsId.PesqMeasurementConfigurationAveragingNumber, SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            result = ConversionStatus.Failed
         End Try
         mt8855PesqMeasurementConfiguration.limitCheckingEnabled = _
             uiPesqMeasurementConfiguration.limitCheckingEnabled
@@ -498,7 +509,8 @@ Partial Public Class Convert
             mt8855PesqMeasurementLimits.lowerLimit = CType(uiPesqMeasurementLimits.lowerLimit, Single)
         Catch ex As Exception
             mt8855PesqMeasurementLimits.lowerLimit = Single.MaxValue
-            result = ConversionStatus.Success
+            invalidList.Add(New InvalidSettingInfo(SettingsId.PesqMeasurementLimitsLowerLimit, SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            result = ConversionStatus.Failed
         End Try
 
         Return result

@@ -266,9 +266,10 @@ Partial Public Class Convert
             ' the catch.
             mt8855LevelMeasurementConfiguration.averagingNumber = CByte(uiLevelMeasurementConfiguration.averagingNumber)
         Catch ex As Exception
-            ' 255 is stored for unparseable averaging counts. No invalid entry is added, so
-            ' status depends only on the frequency checks above.
+            ' 255 is stored for unparseable averaging counts, which are reported in invalidList.
             mt8855LevelMeasurementConfiguration.averagingNumber = 255
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.LevelMeasurementConfigurationAveragingNumber, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            status = ConversionStatus.Failed
         End Try
         mt8855LevelMeasurementConfiguration.limitCheckingEnabled = uiLevelMeasurementConfiguration.limitCheckingEnabled
         Return status
@@ -309,8 +310,8 @@ Partial Public Class Convert
 
     ''' <summary>
     ''' Each limit is parsed on its own, so one bad field does not stop the rest. Any field that
-    ''' cannot be parsed gets Single.MaxValue, whether it is an upper or a lower limit. In the
-    ''' code shown, status is never set to Failed and invalidList is not used.
+    ''' cannot be parsed gets Single.MaxValue, whether it is an upper or a lower limit, and is
+    ''' reported in invalidList with status Failed.
     ''' </summary>
     Private Shared Function ConvertUiToMt8855LevelMeasurementLimits( _
             ByVal uiLevelMeasurementLimits As UserInterfaceBase.LevelMeasurementLimits, _
@@ -324,73 +325,85 @@ Partial Public Class Convert
             mt8855LevelMeasurementLimits.referenceFrequencyUpperLimitAnalogue = CSng(uiLevelMeasurementLimits.referenceFrequencyUpperLimitAnalogue)
         Catch ex As Exception
             mt8855LevelMeasurementLimits.referenceFrequencyUpperLimitAnalogue = Single.MaxValue
-            status = ConversionStatus.Success
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.LevelMeasurementLimitsReferenceFrequencyUpperLimitAnalogue, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            status = ConversionStatus.Failed
         End Try
         Try
             mt8855LevelMeasurementLimits.referenceFrequencyLowerLimitAnalogue = CSng(uiLevelMeasurementLimits.referenceFrequencyLowerLimitAnalogue)
         Catch ex As Exception
             mt8855LevelMeasurementLimits.referenceFrequencyLowerLimitAnalogue = Single.MaxValue
-            status = ConversionStatus.Success
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.LevelMeasurementLimitsReferenceFrequencyLowerLimitAnalogue, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            status = ConversionStatus.Failed
         End Try
         Try
             mt8855LevelMeasurementLimits.referenceFrequencyUpperLimitBluetooth = CSng(uiLevelMeasurementLimits.referenceFrequencyUpperLimitBluetooth)
         Catch ex As Exception
             mt8855LevelMeasurementLimits.referenceFrequencyUpperLimitBluetooth = Single.MaxValue
-            status = ConversionStatus.Success
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.LevelMeasurementLimitsReferenceFrequencyUpperLimitBluetooth, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            status = ConversionStatus.Failed
         End Try
         Try
             mt8855LevelMeasurementLimits.referenceFrequencyLowerLimitBluetooth = CSng(uiLevelMeasurementLimits.referenceFrequencyLowerLimitBluetooth)
         Catch ex As Exception
             mt8855LevelMeasurementLimits.referenceFrequencyLowerLimitBluetooth = Single.MaxValue
-            status = ConversionStatus.Success
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.LevelMeasurementLimitsReferenceFrequencyLowerLimitBluetooth, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            status = ConversionStatus.Failed
         End Try
         Try
             mt8855LevelMeasurementLimits.frequency1UpperLimit = CSng(uiLevelMeasurementLimits.frequency1UpperLimit)
         Catch ex As Exception
             mt8855LevelMeasurementLimits.frequency1UpperLimit = Single.MaxValue
-            status = ConversionStatus.Success
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.LevelMeasurementLimitsFrequency1UpperLimit, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            status = ConversionStatus.Failed
         End Try
         Try
             mt8855LevelMeasurementLimits.frequency1LowerLimit = CSng(uiLevelMeasurementLimits.frequency1LowerLimit)
         Catch ex As Exception
             mt8855LevelMeasurementLimits.frequency1LowerLimit = Single.MaxValue
-            status = ConversionStatus.Success
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.LevelMeasurementLimitsFrequency1LowerLimit, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            status = ConversionStatus.Failed
         End Try
         Try
             mt8855LevelMeasurementLimits.frequency2UpperLimit = CSng(uiLevelMeasurementLimits.frequency2UpperLimit)
         Catch ex As Exception
             mt8855LevelMeasurementLimits.frequency2UpperLimit = Single.MaxValue
-            status = ConversionStatus.Success
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.LevelMeasurementLimitsFrequency2UpperLimit, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            status = ConversionStatus.Failed
         End Try
         Try
             mt8855LevelMeasurementLimits.frequency2LowerLimit = CSng(uiLevelMeasurementLimits.frequency2LowerLimit)
         Catch ex As Exception
             mt8855LevelMeasurementLimits.frequency2LowerLimit = Single.MaxValue
-            status = ConversionStatus.Success
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.LevelMeasurementLimitsFrequency2LowerLimit, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            status = ConversionStatus.Failed
         End Try
         Try
             mt8855LevelMeasurementLimits.frequency3UpperLimit = CSng(uiLevelMeasurementLimits.frequency3UpperLimit)
         Catch ex As Exception
             mt8855LevelMeasurementLimits.frequency3UpperLimit = Single.MaxValue
-            status = ConversionStatus.Success
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.LevelMeasurementLimitsFrequency3UpperLimit, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            status = ConversionStatus.Failed
         End Try
         Try
             mt8855LevelMeasurementLimits.frequency3LowerLimit = CSng(uiLevelMeasurementLimits.frequency3LowerLimit)
         Catch ex As Exception
             mt8855LevelMeasurementLimits.frequency3LowerLimit = Single.MaxValue
-            status = ConversionStatus.Success
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.LevelMeasurementLimitsFrequency3LowerLimit, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            status = ConversionStatus.Failed
         End Try
         Try
             mt8855LevelMeasurementLimits.frequency4UpperLimit = CSng(uiLevelMeasurementLimits.frequency4UpperLimit)
         Catch ex As Exception
             mt8855LevelMeasurementLimits.frequency4UpperLimit = Single.MaxValue
-            status = ConversionStatus.Success
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.LevelMeasurementLimitsFrequency4UpperLimit, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            status = ConversionStatus.Failed
         End Try
         Try
             mt8855LevelMeasurementLimits.frequency4LowerLimit = CSng(uiLevelMeasurementLimits.frequency4LowerLimit)
         Catch ex As Exception
             mt8855LevelMeasurementLimits.frequency4LowerLimit = Single.MaxValue
-            status = ConversionStatus.Success
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.LevelMeasurementLimitsFrequency4LowerLimit, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            status = ConversionStatus.Failed
         End Try
         Return status
     End Function
@@ -425,8 +438,8 @@ Partial Public Class Convert
 
     ''' <summary>
     ''' Harmonic selection and result units are copied as set. The two counts are parsed to
-    ''' Byte, and a failure falls back to 255 for that field only. The function returns Success
-    ''' unless that changes.
+    ''' Byte, and a failure falls back to 255 for that field only, is reported in invalidList and
+    ''' makes the function return Failed.
     ''' </summary>
     Private Shared Function ConvertUiToMt8855ThdMeasurementConfiguration( _
             ByVal uiThdMeasurementConfiguration As UserInterfaceBase.ThdMeasurementConfiguration, _
@@ -441,7 +454,8 @@ Partial Public Class Convert
             mt8855ThdMeasurementConfiguration.numberOfHarmonics = CByte(uiThdMeasurementConfiguration.numberOfHarmonics)
         Catch ex As Exception
             mt8855ThdMeasurementConfiguration.numberOfHarmonics = 255
-            status = ConversionStatus.Success
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.ThdMeasurementConfigurationNumberOfHarmonics, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            status = ConversionStatus.Failed
         End Try
         mt8855ThdMeasurementConfiguration.resultUnits = uiThdMeasurementConfiguration.resultUnits
         mt8855ThdMeasurementConfiguration.averagingEnabled = uiThdMeasurementConfiguration.averagingEnabled
@@ -449,7 +463,8 @@ Partial Public Class Convert
             mt8855ThdMeasurementConfiguration.averagingNumber = CByte(uiThdMeasurementConfiguration.averagingNumber)
         Catch ex As Exception
             mt8855ThdMeasurementConfiguration.averagingNumber = 255
-            status = ConversionStatus.Success
+            invalidList.Add(New MT8855.InvalidSettingInfo(MT8855.SettingsId.ThdMeasurementConfigurationAveragingNumber, MT8855.SettingsStatusCode.InvalidValue, Nothing, Nothing))
+            status = ConversionStatus.Failed
         End Try
         mt8855ThdMeasurementConfiguration.limitCheckingEnabled = uiThdMeasurementConfiguration.limitCheckingEnabled
         Return status

@@ -68,7 +68,7 @@ Namespace Rendalor.SELNOVAN.MT8855x.TestSet
       ERR_ITEM_INVALID_FOR_FILE = 17
     End Enum
 
-    ''' <summary>The ranged settings a Set or LoadSettings can reject.</summary>
+    ''' <summary>The ranged settings a Set or LoadSettings can reject, and the fields whose text the program could not read.</summary>
     Public Enum SettingsId
       SignalLevel
       SignalLevelStart
@@ -98,6 +98,50 @@ Namespace Rendalor.SELNOVAN.MT8855x.TestSet
       FrequencyResponseMeasurementLimitsUpperSegment2StopFrequency
       FrequencyResponseMeasurementLimitsUpperSegment3StartFrequency
       FrequencyResponseMeasurementLimitsUpperSegment3StopFrequency
+      LevelMeasurementConfigurationAveragingNumber
+      LevelMeasurementLimitsReferenceFrequencyUpperLimitAnalogue
+      LevelMeasurementLimitsReferenceFrequencyLowerLimitAnalogue
+      LevelMeasurementLimitsReferenceFrequencyUpperLimitBluetooth
+      LevelMeasurementLimitsReferenceFrequencyLowerLimitBluetooth
+      LevelMeasurementLimitsFrequency1UpperLimit
+      LevelMeasurementLimitsFrequency1LowerLimit
+      LevelMeasurementLimitsFrequency2UpperLimit
+      LevelMeasurementLimitsFrequency2LowerLimit
+      LevelMeasurementLimitsFrequency3UpperLimit
+      LevelMeasurementLimitsFrequency3LowerLimit
+      LevelMeasurementLimitsFrequency4UpperLimit
+      LevelMeasurementLimitsFrequency4LowerLimit
+      ThdMeasurementConfigurationNumberOfHarmonics
+      ThdMeasurementConfigurationAveragingNumber
+      ThdMeasurementLimitsUpperLimit
+      ThdPlusNMeasurementConfigurationAveragingNumber
+      ThdPlusNMeasurementLimitsUpperLimit
+      SinadMeasurementConfigurationAveragingNumber
+      SinadMeasurementLimitsLowerLimit
+      StereoSeparationMeasurementConfigurationAveragingNumber
+      StereoSeparationMeasurementLimitsLowerLimit
+      StereoPhaseMeasurementConfigurationAveragingNumber
+      StereoPhaseMeasurementLimitsLimit
+      PesqMeasurementConfigurationDelayTime
+      PesqMeasurementConfigurationAveragingNumber
+      PesqMeasurementLimitsLowerLimit
+      ThdPlusNvsFrequencyMeasurementConfigurationNumberOfFrequencySteps
+      ThdPlusNvsFrequencyMeasurementConfigurationAveragingNumber
+      ThdPlusNvsLevelMeasurementConfigurationNumberOfLevelSteps
+      ThdPlusNvsLevelMeasurementConfigurationAveragingNumber
+      FrequencyResponseMeasurementConfigurationAveragingNumber
+      FrequencyResponseMeasurementLimitsUpperSegment1StartLimit
+      FrequencyResponseMeasurementLimitsUpperSegment1StopLimit
+      FrequencyResponseMeasurementLimitsLowerSegment1StartLimit
+      FrequencyResponseMeasurementLimitsLowerSegment1StopLimit
+      FrequencyResponseMeasurementLimitsUpperSegment2StartLimit
+      FrequencyResponseMeasurementLimitsUpperSegment2StopLimit
+      FrequencyResponseMeasurementLimitsLowerSegment2StartLimit
+      FrequencyResponseMeasurementLimitsLowerSegment2StopLimit
+      FrequencyResponseMeasurementLimitsUpperSegment3StartLimit
+      FrequencyResponseMeasurementLimitsUpperSegment3StopLimit
+      FrequencyResponseMeasurementLimitsLowerSegment3StartLimit
+      FrequencyResponseMeasurementLimitsLowerSegment3StopLimit
     End Enum
 
     Public Enum MeasurementValidationSettingsId

@@ -231,6 +231,30 @@ Public Class MeasurementTests
   End Sub
 
   <Fact>
+  Public Sub UnreadableEntriesAreRefusedByNameAndNothingIsSet()
+    Dim window As Form = Start()
+    Dim before, measured As MT8855.MeasurementConfiguration
+    Unit.GetMeasurementConfiguration(before)
+    Dim config As UserInterfaceBase.MeasurementConfiguration = Shown(window)
+    config.thdMeasurementLimits.upperLimit = "abc"
+    config.sinadMeasurementLimits.lowerLimit = "x"
+    config.thdPlusNvsLevelMeasurementConfiguration.numberOfLevelSteps = "many"
+    config.frequencyResponseMeasurementLimits.upperSegment1StartLimit = ""
+
+    Using boxes As New MessageBoxes(DialogResult.OK)
+      Assert.True(Configure(window, config).ValidationFailed)
+      Assert.Single(boxes.Shown)
+      For Each setting As String In {"Thd Measurement Limits Upper Limit", "Sinad Measurement Limits Lower Limit",
+                                     "Thd Plus Nvs Level Measurement Configuration Number Of Level Steps", "Frequency Response Measurement Limits Upper Segment1 Start Limit"}
+        Assert.Contains("The " & setting & " is not a valid entry.", boxes.Shown(0))
+      Next
+    End Using
+    Unit.GetMeasurementConfiguration(measured)
+    Assert.Equal(before.thdMeasurementLimits.upperLimit, measured.thdMeasurementLimits.upperLimit)
+    Assert.Equal(before.sinadMeasurementLimits.lowerLimit, measured.sinadMeasurementLimits.lowerLimit)
+  End Sub
+
+  <Fact>
   Public Sub ExportWritesTheResultsToXml()
     Dim window As Form = Start()
     RunOnce(window)
