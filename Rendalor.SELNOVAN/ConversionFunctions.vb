@@ -677,18 +677,19 @@ Public Class ConversionFunctions
     Public Shared Function ConvertMeasurementFrequencyNumericToString(ByVal measurementFrequency As UInt16, ByRef uiMeasurementFrequencyUnits As MeasurementFrequencyUnits) As String
 
         ' Values of 1000 or more are returned as kHz (1500 gives "1.5"). Smaller values are
-        ' returned as Hz digits unchanged. This function never assigns
-        ' uiMeasurementFrequencyUnits.
+        ' returned as Hz digits unchanged. uiMeasurementFrequencyUnits is set to the unit used.
         Try
 
             If measurementFrequency >= mkHztoHzScaleFactor Then
 
                 ' Dividing UInt16 with / gives a Double, so the fraction is kept: 1234 gives
                 ' "1.234".
+                uiMeasurementFrequencyUnits = MeasurementFrequencyUnits.kHz
                 Return (measurementFrequency / mkHztoHzScaleFactor).ToString
 
             Else
 
+                uiMeasurementFrequencyUnits = MeasurementFrequencyUnits.Hz
                 Return measurementFrequency.ToString
 
             End If
