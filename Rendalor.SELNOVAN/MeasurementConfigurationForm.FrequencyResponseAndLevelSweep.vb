@@ -256,8 +256,9 @@ Partial Public Class MeasurementConfigurationForm
     Private Function CreateTHDpNvsLevelSettings() As SettingsTable
         ' Detect whether the stimulus is Bluetooth or not and set the units for the start and stop level accordingly
         Dim unitsOptions As New Dictionary(Of [Enum], String)
-        ' The level units depend on the stimulus type: a Bluetooth stimulus offers dBr, milliVolts
-        ' and Volts, and any other stimulus offers dBr and dBFS.
+        ' The level units depend on the stimulus type. The listed units are left out of the combo:
+        ' a Bluetooth stimulus drops dBr, milliVolts and Volts, and any other stimulus drops dBr
+        ' and dBFS.
         If mMeasurementConfiguration.thdPlusNvsLevelMeasurementConfiguration.stimulusIsBluetooth = True Then
             unitsOptions.Add(MeasurementLevelUnits.dBr, Nothing)
             unitsOptions.Add(MeasurementLevelUnits.milliVolts, Nothing)
@@ -269,7 +270,7 @@ Partial Public Class MeasurementConfigurationForm
         ' Both level cells are given the same unitsOptions, so start and stop always offer the
         ' same units. The set is chosen once, when the table is built; a later change to
         ' stimulusIsBluetooth does not alter these combos until the table is created again. dBr is
-        ' offered in either case.
+        ' left out in either case.
         Dim startLevelUnits As New TableCell(New ComboBox, mMeasurementConfiguration.thdPlusNvsLevelMeasurementConfiguration.startLevelUnits, unitsOptions)
         Dim stopLevelUnits As New TableCell(New ComboBox, mMeasurementConfiguration.thdPlusNvsLevelMeasurementConfiguration.stopLevelUnits, unitsOptions)
         Dim settingsDefinition As TableRow

@@ -34,9 +34,9 @@ Partial Public Class MeasurementConfigurationForm
         CreateTHDpNvsFreqSettings = New SettingsTable(columnText)
         CreateTHDpNvsFreqSettings.ForeColor = Color.Black
 
-        ' A Bluetooth stimulus offers dBr, mV and V for the level; an analogue stimulus offers dBr
-        ' and dBFS. The stored levelUnits should be one of the offered keys for the combo box to
-        ' show it.
+        ' The listed units are left out of the level combo (their display name is Nothing): a
+        ' Bluetooth stimulus drops dBr, mV and V, and an analogue stimulus drops dBr and dBFS. The
+        ' stored levelUnits should be one of the units left for the combo box to show it.
         If mMeasurementConfiguration.thdPlusNvsFrequencyMeasurementConfiguration.stimulusIsBluetooth = True Then
             levelUnits.Add(MeasurementLevelUnits.dBr, Nothing)
             levelUnits.Add(MeasurementLevelUnits.milliVolts, Nothing)
